@@ -1,4 +1,4 @@
-Imports drameLio_Plus_Lib
+Imports iBell_Plus_Lib
 
 Public Class fclsLoginSchedulerPlus
 

@@ -25,7 +25,7 @@ Partial Class fclsSetupSchoolTermsAndHolidays
     Me.grpboxSemesterSettings = New System.Windows.Forms.GroupBox
     Me.btnCancelTermChanges = New System.Windows.Forms.Button
     Me.lblSchoolYear = New System.Windows.Forms.Label
-    Me.dgvTermGridData = New norbeRen.MyDataGridView.MyDataGridView
+    Me.dgvTermGridData = New Global.norbeRen.MyDataGridView.MyDataGridView
     Me.btnDeleteTerm = New System.Windows.Forms.Button
     Me.btnSaveTerms = New System.Windows.Forms.Button
     Me.btnSetOneTerm = New System.Windows.Forms.Button
@@ -40,7 +40,7 @@ Partial Class fclsSetupSchoolTermsAndHolidays
     Me.rdbtnHolidayNextYear = New System.Windows.Forms.RadioButton
     Me.rdbtnHolidayThisYear = New System.Windows.Forms.RadioButton
     Me.lblHoidayYear = New System.Windows.Forms.Label
-    Me.dgvHolidayGridData = New norbeRen.MyDataGridView.MyDataGridView
+    Me.dgvHolidayGridData = New Global.norbeRen.MyDataGridView.MyDataGridView
     Me.txtboxHolidayName = New System.Windows.Forms.TextBox
     Me.btnCancelHolidayDeletion = New System.Windows.Forms.Button
     Me.lblHolidayDate = New System.Windows.Forms.Label
@@ -411,9 +411,9 @@ Partial Class fclsSetupSchoolTermsAndHolidays
   Friend WithEvents dtpckrHolidayDate As System.Windows.Forms.DateTimePicker
   Friend WithEvents btnCancelHolidayDeletion As System.Windows.Forms.Button
   Friend WithEvents txtboxHolidayName As System.Windows.Forms.TextBox
-  Friend WithEvents dgvHolidayGridData As norbeRen.MyDataGridView.MyDataGridView
+  Friend WithEvents dgvHolidayGridData As Global.norbeRen.MyDataGridView.MyDataGridView
   Friend WithEvents btnDeleteTerm As System.Windows.Forms.Button
-  Friend WithEvents dgvTermGridData As norbeRen.MyDataGridView.MyDataGridView
+  Friend WithEvents dgvTermGridData As Global.norbeRen.MyDataGridView.MyDataGridView
   Friend WithEvents lblHoidayYear As System.Windows.Forms.Label
   Friend WithEvents lblSchoolYear As System.Windows.Forms.Label
   Friend WithEvents rdbtnHolidayThisYear As System.Windows.Forms.RadioButton

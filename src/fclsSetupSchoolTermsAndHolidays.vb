@@ -51,6 +51,25 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   End Sub
 
   ''' <summary>
+  ''' Opens on this year's terms and holidays, with nothing changed yet.
+  ''' </summary>
+  Private Sub fclsSetupSchoolTermsAndHolidays_Load(ByVal sender As Object, ByVal e As EventArgs)
+    objData = New clsDataSource
+    intThisYear = Today.Year
+    objTermUnderChange = New TermUnderChange
+    objHolidayUnderChange = New HolidayUnderChange
+    blnTermSaved = True
+    blnHolidaySaved = True
+    Call SetupTermNameDropDownList()
+    rdbtnThisSchoolYear.Checked = True
+    intCurrentTermYear = intThisYear
+    Call InitialiseTermControls(intThisYear)
+    rdbtnHolidayThisYear.Checked = True
+    intCurrentHolidayYear = intThisYear
+    Call InitialiseHolidayControls(intThisYear)
+  End Sub
+
+  ''' <summary>
   ''' Set-but-unsaved changes are offered for saving before plainly unsaved ones. Answering No
   ''' resets the change tracker.
   ''' </summary>

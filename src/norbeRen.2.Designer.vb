@@ -10,7 +10,7 @@ Partial Public Class norbeRen
     Friend WithEvents btnDayUndo As System.Windows.Forms.Button
     Friend WithEvents pctboxLogo As System.Windows.Forms.PictureBox
     Friend WithEvents btnToday As System.Windows.Forms.Button
-    Friend WithEvents MyDataGridViewDay As norbeRen.MyDataGridView.MyDataGridView
+    Friend WithEvents MyDataGridViewDay As Global.norbeRen.MyDataGridView.MyDataGridView
     Friend WithEvents BellNotifyIcon As System.Windows.Forms.NotifyIcon
     Friend WithEvents AutoClosingTimer As System.Windows.Forms.Timer
     Friend WithEvents btnDayRightArrow As System.Windows.Forms.Button
@@ -41,7 +41,7 @@ Partial Public Class norbeRen
     Friend WithEvents btnTermLeftArrow As System.Windows.Forms.Button
     Friend WithEvents txtboxTerm As System.Windows.Forms.TextBox
     Friend WithEvents btnThisOrNextYear As System.Windows.Forms.Button
-    Friend WithEvents MyDataGridViewSemester As norbeRen.MyDataGridView.MyDataGridView
+    Friend WithEvents MyDataGridViewSemester As Global.norbeRen.MyDataGridView.MyDataGridView
     Friend WithEvents tbCalendar As System.Windows.Forms.TabPage
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents btnNextYear As System.Windows.Forms.Button

@@ -34,7 +34,7 @@ Partial Public Class norbeRen
 
         ValidateLicenseAndActivation = False
         Try
-            Dim objLicMgr As New drameLio_Plus_Lib.LicenseAndActivationInfo(str_drameLioRoot, True)
+            Dim objLicMgr As New iBell_Plus_Lib.LicenseAndActivationInfo(str_drameLioRoot, True)
             objLicMgr.GetInitialCode()
             ' The trial or lease record is written only on the first run. The purchase edition
             ' needs nothing written here.
@@ -140,7 +140,7 @@ Partial Public Class norbeRen
 
     End Sub
     Private Sub ShowHardwareIDs()
-        Dim objHardwareInfo As New drameLio_Plus_Lib.HardwareInfo
+        Dim objHardwareInfo As New iBell_Plus_Lib.HardwareInfo
         MessageBox.Show(objHardwareInfo.GetAndConvertProcessorIdAndMACAddress)
         MessageBox.Show(objHardwareInfo.GetAndConvertIDs)
     End Sub
@@ -181,7 +181,7 @@ Partial Public Class norbeRen
     Private Sub TerminateBeforeOpen(ByVal strMessage As String)
         ' This flag makes the Closing handler skip all save prompts and template processing.
         blnTerminateBeforeOpen = True
-        objDayBell = New drameLio_Plus_Lib.DayBellInfo
+        objDayBell = New iBell_Plus_Lib.DayBellInfo
         mdl_Globals.objMessage.DisplayAndLog(strMessage)
         ' Close is posted to the message loop rather than called directly, so the caller carries
         ' on and returns before the form closes.

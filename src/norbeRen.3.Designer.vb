@@ -12,8 +12,8 @@ Partial Class norbeRen
     Friend WithEvents cmboxTemplateName As System.Windows.Forms.ComboBox
     Friend WithEvents lblTemplateType As System.Windows.Forms.Label
     Friend WithEvents lblTemplateName As System.Windows.Forms.Label
-    Friend WithEvents MyTemplateDayAndTermDataGridView As norbeRen.MyDataGridView.MyDataGridView
-    Friend WithEvents MyTemplateWeekDataGridView As norbeRen.MyTemplateWeekDataGridView.TemplateWeekDataGridView
+    Friend WithEvents MyTemplateDayAndTermDataGridView As Global.norbeRen.MyDataGridView.MyDataGridView
+    Friend WithEvents MyTemplateWeekDataGridView As Global.norbeRen.MyTemplateWeekDataGridView.TemplateWeekDataGridView
     Friend WithEvents tbSettings As System.Windows.Forms.TabPage
     Friend WithEvents grpboxSchoolYearSettings As System.Windows.Forms.GroupBox
     Friend WithEvents lblNoteForSchoolYearSettings As System.Windows.Forms.Label
@@ -31,7 +31,7 @@ Partial Class norbeRen
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents btnNewAlarm As System.Windows.Forms.Button
     Friend WithEvents nudRingPauseSec As System.Windows.Forms.NumericUpDown
-    Friend WithEvents dgvAlarmPattern As norbeRen.MyDataGridView.MyDataGridView
+    Friend WithEvents dgvAlarmPattern As Global.norbeRen.MyDataGridView.MyDataGridView
     Friend WithEvents lblSelectedAudioFile As System.Windows.Forms.Label
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents btnDeleteAlarm As System.Windows.Forms.Button

@@ -1,4 +1,4 @@
-Imports drameLio_Plus_Lib
+Imports iBell_Plus_Lib
 
 Partial Public Class norbeRen
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 Imports System.Xml.Serialization
 Imports System.Threading
 Imports System.Globalization
-Imports drameLio_Plus_Lib
+Imports iBell_Plus_Lib
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class norbeRen
