@@ -3894,7 +3894,7 @@ Public Class clsDataSource
 
         For intCount As Integer = 0 To 1
 
-            dbConnection = New OleDbConnection(str_iBellDB_ConnectionString(intCount))
+            dbConnection = New OleDbConnection(str_iBellDB_ConnectionString)
             dbSqlCmd = New OleDbCommand
             dbSqlCmd.Connection = dbConnection
             Dim strSql As String = ""
@@ -3948,7 +3948,7 @@ Public Class clsDataSource
         Dim dbConnection As OleDbConnection
         For intCount As Integer = 0 To 1
 
-            dbConnection = New OleDbConnection(str_iBellDB_ConnectionString(intCount))
+            dbConnection = New OleDbConnection(str_iBellDB_ConnectionString)
             dbSqlCmd = New OleDbCommand
             dbSqlCmd.Connection = dbConnection
             Dim strSql As String
