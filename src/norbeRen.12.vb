@@ -457,7 +457,7 @@ Partial Public Class norbeRen
 
     Private Sub lnklblVisit_drameLioWebsite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnklblVisit_drameLioWebsite.LinkClicked
         ' Marks the link as visited before the site is opened in the default browser.
-        lnklbl_drameLioURL.LinkVisited = True
+        lnklblVisit_drameLioWebsite.LinkVisited = True
         System.Diagnostics.Process.Start("http://www.alarm-systems.example")
     End Sub     'lnklblVisit_drameLioWebsite_LinkClicked
 

@@ -10,7 +10,7 @@ Partial Public Class norbeRen
     ''' This handler runs only when the tab control's DrawMode is set to owner-draw. The selected
     ''' tab's caption is drawn bold and red, and every other tab's caption is drawn black.
     ''' </summary>
-    Private Sub TabControl1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles TabControl1.DrawItem
+    Private Sub TabControl1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles tbTabs.DrawItem
         Dim tc As TabControl = DirectCast(sender, TabControl)
         Dim g As Graphics = e.Graphics
         Dim f As Font = tc.Font

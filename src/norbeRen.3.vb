@@ -578,6 +578,19 @@ Partial Public Class norbeRen
             ' it left in the database.
             objSetupSystem.ShowDialog()
 
+            ShowSystemSettings()
+        Catch ex As Exception
+            objMessage.DisplayAndLog("btnManageSystemSettings_Click() Exception: " & ex.Message)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Reloads the system settings and shows them. The Alarm and Drill tabs are rebuilt when the
+    ''' alarm device type changed, as it does at start-up.
+    ''' </summary>
+    Private Sub ShowSystemSettings()
+        Try
             'after system setup form is closed (hidden) 
             objData.RetrieveSystemData()     'reload system settings and relay port name
             Me.chkboxMobileAlarmControl.Checked = objData.SystemData.SetMobileAlarm     'show Mobile Alarm Control setting
@@ -642,7 +655,7 @@ Partial Public Class norbeRen
             End If
 
         Catch ex As Exception
-            objMessage.DisplayAndLog("btnManageSystemSettings_Click() Exception: " & ex.Message)
+            objMessage.DisplayAndLog("ShowSystemSettings() Exception: " & ex.Message)
         End Try
 
     End Sub

@@ -16,7 +16,7 @@ Partial Class norbeRen
     ''' </summary>
     Private Sub WelcomeTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles WelcomeTimer.Tick
         WelcomeTimer.Stop()
-        Dim objWelcome As New fclsWelcome(str_iBellRoot)
+        Dim objWelcome As New fclsWelcome(str_drameLioRoot)
         objWelcome.Show()
         WelcomeTimer.Dispose()
     End Sub
@@ -25,8 +25,8 @@ Partial Class norbeRen
     ''' Template names are reloaded on each visit to the Year tab, so templates created elsewhere
     ''' appear.
     ''' </summary>
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        If TabControl1.SelectedTab Is tpYear Then
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbTabs.SelectedIndexChanged
+        If tbTabs.SelectedTab Is tpYear Then
             UpdateTemplateNameListOnYearTab()
         End If
     End Sub

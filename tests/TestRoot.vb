@@ -2,22 +2,35 @@ Imports System.IO
 
 ''' <summary>
 ''' A fresh program root for one test: Database\ with the shipped schema and an empty database file,
-''' and the log under it. Answers the message boxes the code shows, keeping their texts.
+''' and the log under it. Answers the message boxes the code shows, keeping their texts, and hands
+''' any other modal dialog to DialogHandler (which by default cancels it).
 ''' </summary>
 Friend Class TestRoot
     Implements IDisposable
 
     Private strPath As String
+    Private blnOwnFolder As Boolean
+    Private objDialogHandler As Action(Of Form) = Sub(frmDialog) frmDialog.DialogResult = DialogResult.Cancel
     Private WithEvents tmrAnswer As New System.Windows.Forms.Timer
     Private ltMessages As New List(Of String)
     Private intAnswer As DialogResult = DialogResult.OK
 
-    Public Sub New()
-        strPath = Path.Combine(Path.GetTempPath(), "norbeRen-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Path.Combine(strPath, "Database"))
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "iBellPlusDB.sql"), _
-            Path.Combine(strPath, "Database", "iBellPlusDB.sql"))
+    ''' <summary>
+    ''' A new temporary root, or, for the program's own start-up, its folder with a new database.
+    ''' </summary>
+    Public Sub New(Optional ByVal blnProgramFolder As Boolean = False)
+        blnOwnFolder = Not blnProgramFolder
+        strPath = IO.Path.GetDirectoryName(GetType(norbeRen).Assembly.Location)
+        If blnOwnFolder Then
+            strPath = Path.Combine(Path.GetTempPath(), "norbeRen-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(Path.Combine(strPath, "Database"))
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", "iBellPlusDB.sql"), _
+                Path.Combine(strPath, "Database", "iBellPlusDB.sql"))
+        End If
         File.WriteAllBytes(Path.Combine(strPath, "Database", "iBellPlusDB.mdb"), New Byte() {})
+        ' Records this machine's first start, so no first-run dialog waits for an answer.
+        Dim objLicence As New iBell_Plus_Lib.LicenseAndActivationInfo(strPath, True)
+        objLicence.GetInitialCode()
         mdl_Globals.objMessage = New clsSchedulerMessage(strPath)
         tmrAnswer.Interval = 100
         tmrAnswer.Start()
@@ -48,6 +61,15 @@ Friend Class TestRoot
     End Property
 
     ''' <summary>
+    ''' What is done with a modal dialog other than a message box.
+    ''' </summary>
+    Public WriteOnly Property DialogHandler() As Action(Of Form)
+        Set(ByVal value As Action(Of Form))
+            objDialogHandler = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' A data source on this root with its DataSet loaded.
     ''' </summary>
     Public Function OpenData() As clsDataSource
@@ -69,20 +91,29 @@ Friend Class TestRoot
     End Sub
 
     Private Sub tmrAnswer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrAnswer.Tick
+        Dim frmModal As Form = Nothing
         For Each frmOpen As Form In Application.OpenForms
             If frmOpen.GetType().Name = "MessageBoxForm" AndAlso frmOpen.Visible Then
                 Dim fldText = frmOpen.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 ltMessages.Add(CStr(fldText.GetValue(frmOpen)))
                 frmOpen.DialogResult = intAnswer
-                Exit For
+                Return
+            ElseIf frmOpen.Modal AndAlso frmOpen.Visible Then
+                frmModal = frmOpen
             End If
         Next
+        ' Posted, not called: a dialog the handler opens must not hold up this timer's ticks.
+        If frmModal IsNot Nothing Then frmModal.BeginInvoke(objDialogHandler, frmModal)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         tmrAnswer.Stop()
         Try
-            Directory.Delete(strPath, True)
+            If blnOwnFolder Then
+                Directory.Delete(strPath, True)
+            Else
+                File.Delete(Path.Combine(strPath, "Database", "iBellPlusDB.mdb"))
+            End If
         Catch ex As IOException
         End Try
     End Sub
