@@ -69,10 +69,11 @@ Partial Public Class norbeRen
 
     ''' <summary>
     ''' FindWindow returns IntPtr.Zero when no window matches, and Nothing for either argument
-    ''' matches any class or title.
+    ''' matches any class or title. The class name is marshalled as a plain string, so that Nothing
+    ''' passes as a null pointer on every runtime.
     ''' </summary>
     Private Declare Auto Function FindWindow Lib "user32" _
-        (ByVal lpClassName As String, _
+        (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpClassName As String, _
          ByVal lpWindowName As String) _
         As IntPtr
 

@@ -41,6 +41,45 @@ Public Class StartupTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The system settings job: the notice to the bell controller finds no controller window,
+    ''' shows the warning, and the save completes.
+    ''' </summary>
+    <Fact>
+    Public Sub ASavedDeviceTypeWarnsThatTheControllerIsAbsentAndIsShown()
+        Using objRoot As New TestRoot(True)
+            objRoot.OpenData()
+            objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
+            Dim intStep As Integer = 0
+            objRoot.DialogHandler = Sub(frmSettings)
+                                        intStep += 1
+                                        Select Case intStep
+                                            Case 1
+                                                frmSettings.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
+                                                frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
+                                                DirectCast(frmSettings.Controls.Find("btnLogin", True)(0), Button).PerformClick()
+                                            Case 2
+                                                DirectCast(frmSettings.Controls.Find("rdbtnAudioSpeaker", True)(0), RadioButton).PerformClick()
+                                            Case 3
+                                                DirectCast(frmSettings.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                            Case Else
+                                                frmSettings.DialogResult = DialogResult.Cancel
+                                        End Select
+                                    End Sub
+            Dim frmMain As New norbeRen
+            frmMain.Show()
+            Application.DoEvents()
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbSettings", True)(0)
+            DirectCast(frmMain.Controls.Find("btnManageSystemSettings", True)(0), Button).PerformClick()
+
+            Assert.Contains("The iBell - Controller Plus window name was not found." & vbCrLf & "Please ensure iBell Controller program is running.", objRoot.Messages)
+            Assert.Equal("Changes have been saved.", objRoot.Messages(objRoot.Messages.Count - 1))
+            Assert.Equal("Audio Speaker", ControlText(frmMain, "txtBoxBellDeviceType"))
+            frmMain.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheLoginRefusesAWrongPasswordAndTheProgramCloses()
         Using objRoot As New TestRoot(True)
