@@ -10,6 +10,13 @@ Namespace Global.iBell_Plus_Lib
         Private strDuration As String
         Private strConfirm As String
 
+        Public Sub New()
+            strName = ""
+            strStart = ""
+            strDuration = ""
+            strConfirm = ""
+        End Sub
+
         ''' <summary>
         ''' Bell title; special events are named "#n-k title"
         ''' </summary>
