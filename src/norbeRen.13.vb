@@ -55,6 +55,13 @@ Partial Public Class norbeRen
         lctnWeekOffset = MyTemplateWeekDataGridView.Location
         lctnTermOffset = MyTemplateDayAndTermDataGridView.Location
         lctnRingGapSetOffset = dgvAlarmPattern.Location
+        ' The bell and drill pickers edit a time of day, and their text is stored as the time, as
+        ' in the special event dialog.
+        For Each dtpTime As DateTimePicker In New DateTimePicker() {dtpBellStartTime, dtpDrillStart, dtpDrillEnd}
+            dtpTime.ShowUpDown = True
+            dtpTime.Format = DateTimePickerFormat.Custom
+            dtpTime.CustomFormat = "h:mm tt"
+        Next
         ShowSystemSettings()
 
         ShowSpecificDayTimetable(Today)

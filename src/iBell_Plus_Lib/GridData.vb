@@ -7,13 +7,13 @@ Namespace Global.iBell_Plus_Lib
     Public Class DayGridData
         Private strName As String
         Private strStart As String
-        Private strDuration As String
+        Private objDuration As Object
         Private strConfirm As String
 
         Public Sub New()
             strName = ""
             strStart = ""
-            strDuration = ""
+            objDuration = ""
             strConfirm = ""
         End Sub
 
@@ -40,14 +40,14 @@ Namespace Global.iBell_Plus_Lib
             End Set
         End Property
         ''' <summary>
-        ''' Ring seconds as text
+        ''' Ring seconds: text, or the number the ring seconds box puts in the grid
         ''' </summary>
-        Public Property Duration() As String
+        Public Property Duration() As Object
             Get
-                Return strDuration
+                Return objDuration
             End Get
-            Set(ByVal value As String)
-                strDuration = value
+            Set(ByVal value As Object)
+                objDuration = value
             End Set
         End Property
         ''' <summary>
