@@ -149,7 +149,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   Private Function CheckAndProcessSettledTerm() As Boolean
     ' Settled is set once a term change has been accepted with OK. If saving fails, the radio
     ' button for the year being edited is checked again.
-    If Not objTermUnderChange.Settled Then
+    If objTermUnderChange.Settled Then
       If MessageBox.Show("Would you like to save term changes?", "Confirm saving term changes", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
         If Not ProcessAndSaveTermInfo() Then
           If intCurrentTermYear = intThisYear Then
@@ -381,8 +381,8 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
         dtPickerTermStartDate.Text = New DateTime(intCurrentTermYear, 1, 1)
         dtPickerTermEndDate.Text = New DateTime(intCurrentTermYear, 1, 1)
       Else
-        dtPickerTermStartDate.Text = Today.ToString
-        dtPickerTermEndDate.Text = Today.ToString()
+        dtPickerTermStartDate.Text = Today.ToShortDateString
+        dtPickerTermEndDate.Text = Today.ToShortDateString()
       End If
     Else
       cmboxTermNumberList.Text = intTermNo
@@ -927,11 +927,11 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
         ltHolidayGridData.Insert(objHolidayUnderChange.RowIndex, objHolidayUnderChange.RowBackup)
       Else
         txtboxHolidayName.Text = ""
-        dtpckrHolidayDate.Text = Today.Date
+        dtpckrHolidayDate.Value = Today.Date
       End If
     Else
       txtboxHolidayName.Text = ""
-      dtpckrHolidayDate.Text = Today.Date
+      dtpckrHolidayDate.Value = Today.Date
     End If
     objHolidayUnderChange = New HolidayUnderChange
     Call RefreshHolidayGridView()
@@ -1241,13 +1241,8 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
 
       'Put data for this holiday into text boxes
       txtboxHolidayName.Text = ltHolidayGridData(intIndexNo).Holiday
-      ' Every-year rows get year 9000 appended before the picker reads the text, matching the
-      ' range set for that list.
-      If intCurrentHolidayYear = 9000 Then
-        dtpckrHolidayDate.Text = ltHolidayGridData(intIndexNo).Day & "/" & 9000
-      Else
-        dtpckrHolidayDate.Text = ltHolidayGridData(intIndexNo).Day
-      End If
+      ' Every-year rows are dated in year 9000, matching the range set for that list.
+      dtpckrHolidayDate.Value = ltHolidayGridData(intIndexNo).GetDate
       'Set up to change an existing holiday saved in objHolidayUnderChange; not ltHolidayGridData
       objHolidayUnderChange = New HolidayUnderChange(ltHolidayGridData(intIndexNo), 2, intIndexNo, False)
       btnSetOneHoliday.Enabled = False

@@ -790,7 +790,7 @@ Partial Public Class norbeRen
             ' is not raised without need.
             If Not objDayDrillInfo.DrillDate = dtpDrillDate.Value.Date Then
 
-                dtpDrillDate.Text = objDayDrillInfo.DrillDate.ToString()
+                dtpDrillDate.Value = objDayDrillInfo.DrillDate
 
             End If
 

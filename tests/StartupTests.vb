@@ -9,6 +9,26 @@ Public Class StartupTests
         Return frmMain.Controls.Find(strName, True)(0).Text
     End Function
 
+    ''' <summary>
+    ''' The main form started on a database whose licensee the test records itself.
+    ''' </summary>
+    Private Function StartLicensed(ByVal objRoot As TestRoot) As Form
+        objRoot.OpenData()
+        objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
+        Dim frmMain As New norbeRen
+        frmMain.Show()
+        Application.DoEvents()
+        Return frmMain
+    End Function
+
+    ''' <summary>
+    ''' Clicks a button on one of the main form's tabs, as a user would after choosing the tab.
+    ''' </summary>
+    Private Sub ClickOnTab(ByVal frmMain As Form, ByVal strTab As String, ByVal strButton As String)
+        DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find(strTab, True)(0)
+        DirectCast(frmMain.Controls.Find(strButton, True)(0), Button).PerformClick()
+    End Sub
+
     <Fact>
     Public Sub WithoutALicenseeTheProgramClosesWithTheLicenceMessage()
         Using objRoot As New TestRoot(True)
@@ -24,11 +44,7 @@ Public Class StartupTests
     <Fact>
     Public Sub WithALicenseeItOpensOnTodaysTimetableWithTheTabsFilled()
         Using objRoot As New TestRoot(True)
-            objRoot.OpenData()
-            objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
-            Dim frmMain As New norbeRen
-            frmMain.Show()
-            Application.DoEvents()
+            Dim frmMain As Form = StartLicensed(objRoot)
 
             Assert.Empty(objRoot.Messages)
             Assert.Equal("Licensed to: Kowhai School", ControlText(frmMain, "lblLicenseStatement"))
@@ -48,8 +64,6 @@ Public Class StartupTests
     <Fact>
     Public Sub ASavedDeviceTypeWarnsThatTheControllerIsAbsentAndIsShown()
         Using objRoot As New TestRoot(True)
-            objRoot.OpenData()
-            objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
             Dim intStep As Integer = 0
             objRoot.DialogHandler = Sub(frmSettings)
                                         intStep += 1
@@ -66,16 +80,34 @@ Public Class StartupTests
                                                 frmSettings.DialogResult = DialogResult.Cancel
                                         End Select
                                     End Sub
-            Dim frmMain As New norbeRen
-            frmMain.Show()
-            Application.DoEvents()
+            Dim frmMain As Form = StartLicensed(objRoot)
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbSettings", True)(0)
-            DirectCast(frmMain.Controls.Find("btnManageSystemSettings", True)(0), Button).PerformClick()
+            ClickOnTab(frmMain, "tbSettings", "btnManageSystemSettings")
 
             Assert.Contains("The iBell - Controller Plus window name was not found." & vbCrLf & "Please ensure iBell Controller program is running.", objRoot.Messages)
             Assert.Equal("Changes have been saved.", objRoot.Messages(objRoot.Messages.Count - 1))
             Assert.Equal("Audio Speaker", ControlText(frmMain, "txtBoxBellDeviceType"))
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheSchoolSettingsOpenOnThisYearAndCloseWithNothingToSave()
+        Using objRoot As New TestRoot(True)
+            Dim strTermYear As String = ""
+            Dim strHolidayYear As String = ""
+            objRoot.DialogHandler = Sub(frmSchool)
+                                        strTermYear = frmSchool.Controls.Find("lblSchoolYear", True)(0).Text
+                                        strHolidayYear = frmSchool.Controls.Find("lblHoidayYear", True)(0).Text
+                                        frmSchool.DialogResult = DialogResult.Cancel
+                                    End Sub
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Assert.Equal("in Year " & Today.Year, strTermYear)
+            Assert.Equal("in Year " & Today.Year, strHolidayYear)
+            Assert.Empty(objRoot.Messages)
             frmMain.Close()
         End Using
     End Sub
