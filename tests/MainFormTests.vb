@@ -1,9 +1,10 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The main form's start-up, from its Load, on a database in the program's folder.
+''' The main form from its own start-up (its Load), on a database in the program's folder, and the
+''' jobs started from it.
 ''' </summary>
-Public Class StartupTests
+Public Class MainFormTests
 
     Private Function ControlText(ByVal frmMain As Form, ByVal strName As String) As String
         Return frmMain.Controls.Find(strName, True)(0).Text
@@ -108,6 +109,54 @@ Public Class StartupTests
             Assert.Equal("in Year " & Today.Year, strTermYear)
             Assert.Equal("in Year " & Today.Year, strHolidayYear)
             Assert.Empty(objRoot.Messages)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCalendarMovesToNextYearAndBackToThisMonth()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim calMonth As MonthCalendar = frmMain.Controls.Find("MonthCalendar", True)(0)
+
+            ClickOnTab(frmMain, "tbCalendar", "btnNextYear")
+            Assert.Equal(New Date(Today.Year + 1, 1, 1), calMonth.MinDate)
+            Assert.Equal(New Date(Today.Year + 1, 12, 31), calMonth.MaxDate)
+
+            ClickOnTab(frmMain, "tbCalendar", "btnThisMonth")
+            Assert.Equal(Today, calMonth.SelectionStart)
+            Assert.Empty(objRoot.Messages)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EnteringTheYearTabListsTheTemplateDaysSavedSinceStart()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim objTemplate As New TemplateData
+            objTemplate.Name = "Normal"
+            objTemplate.Settings = "Start@8:30 a.m.^5|"
+            Assert.True(New clsDataSource().SaveTemplate(objTemplate))
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
+
+            Dim lstTemplates As ListBox = frmMain.Controls.Find("lstboxYearTemplateList", True)(0)
+            Assert.Equal(New Object() {"Normal", "No School Bell Day"}, lstTemplates.Items.Cast(Of Object)().ToArray())
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheLogTabShowsTheSchedulerLogOfThisSession()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbLog", True)(0)
+            DirectCast(frmMain.Controls.Find("cmboxLogFileList", True)(0), ComboBox).SelectedIndex = 0
+
+            Dim lstLog As ListBox = frmMain.Controls.Find("lstboxLog", True)(0)
+            Assert.Contains(lstLog.Items.Cast(Of String)(), Function(strLine) strLine.StartsWith("BuildDataSource(): 13 tables were loaded"))
             frmMain.Close()
         End Using
     End Sub
