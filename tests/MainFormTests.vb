@@ -114,6 +114,73 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub ATermSetForNextYearInTheSchoolSettingsIsSavedAndShownOnTheTermTab()
+        Using objRoot As New TestRoot(True)
+            Dim dtStart As New Date(Today.Year + 1, 2, 1)
+            Dim intStep As Integer = 0
+            objRoot.DialogHandler = Sub(frmSchool)
+                                        intStep += 1
+                                        Select Case intStep
+                                            Case 1
+                                                DirectCast(frmSchool.Controls.Find("rdbtnNextSchoolYear", True)(0), RadioButton).PerformClick()
+                                            Case 2
+                                                DirectCast(frmSchool.Controls.Find("cmboxTermNumberList", True)(0), ComboBox).SelectedIndex = 1
+                                                DirectCast(frmSchool.Controls.Find("dtPickerTermStartDate", True)(0), DateTimePicker).Value = dtStart
+                                                DirectCast(frmSchool.Controls.Find("dtPickerTermEndDate", True)(0), DateTimePicker).Value = dtStart.AddDays(60)
+                                            Case 3
+                                                DirectCast(frmSchool.Controls.Find("btnSetOneTerm", True)(0), Button).PerformClick()
+                                            Case 4
+                                                DirectCast(frmSchool.Controls.Find("btnSaveTerms", True)(0), Button).PerformClick()
+                                            Case Else
+                                                frmSchool.DialogResult = DialogResult.Cancel
+                                        End Select
+                                    End Sub
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Dim ltTerms As List(Of TermInfo) = New clsDataSource().GetTermInfoList(dtStart.Year)
+            Assert.Equal(dtStart, ltTerms(0).StartDate)
+            Assert.Equal(dtStart.AddDays(60), ltTerms(0).EndDate)
+            Assert.Contains("Term settings are saved.", objRoot.Messages)
+            ClickOnTab(frmMain, "tbSemester", "btnThisOrNextYear")
+            Assert.Equal("Term 1 in " & dtStart.Year, ControlText(frmMain, "txtboxTerm"))
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AHolidaySetForNextYearInTheSchoolSettingsIsSaved()
+        Using objRoot As New TestRoot(True)
+            Dim dtHoliday As New Date(Today.Year + 1, 3, 1)
+            Dim intStep As Integer = 0
+            objRoot.DialogHandler = Sub(frmSchool)
+                                        intStep += 1
+                                        Select Case intStep
+                                            Case 1
+                                                DirectCast(frmSchool.Controls.Find("rdbtnHolidayNextYear", True)(0), RadioButton).PerformClick()
+                                            Case 2
+                                                frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Show Day"
+                                                DirectCast(frmSchool.Controls.Find("dtpckrHolidayDate", True)(0), DateTimePicker).Value = dtHoliday
+                                                DirectCast(frmSchool.Controls.Find("btnSetOneHoliday", True)(0), Button).PerformClick()
+                                            Case 3
+                                                DirectCast(frmSchool.Controls.Find("btnSaveHolidays", True)(0), Button).PerformClick()
+                                            Case Else
+                                                frmSchool.DialogResult = DialogResult.Cancel
+                                        End Select
+                                    End Sub
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Dim ltHolidays As List(Of HolidayInfo) = New clsDataSource().GetHolidayOfSortedDatesList(dtHoliday.Year)
+            Assert.Equal("Show Day", ltHolidays(0).Name)
+            Assert.Equal(dtHoliday, ltHolidays(0).Day)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheCalendarMovesToNextYearAndBackToThisMonth()
         Using objRoot As New TestRoot(True)
             Dim frmMain As Form = StartLicensed(objRoot)
