@@ -92,6 +92,43 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Makes a cell of a grid current and raises its cell click, as a mouse click on it does.
+    ''' </summary>
+    Private Sub ClickCell(ByVal grdGrid As DataGridView, ByVal intColumn As Integer, ByVal intRow As Integer)
+        grdGrid.CurrentCell = grdGrid(intColumn, intRow)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(grdGrid, New Object() {New DataGridViewCellEventArgs(intColumn, intRow)})
+    End Sub
+
+    ''' <summary>
+    ''' The day timetable job: a bell added to today's timetable is saved, after the warning that
+    ''' the bell controller is absent.
+    ''' </summary>
+    <Fact>
+    Public Sub ABellAddedToTodaysTimetableIsSavedAfterTheControllerWarning()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
+
+            ClickCell(grdDay, 0, 0)
+            frmMain.Controls.Find("cmboxBellTitle", True)(0).Text = "Assembly"
+            ClickCell(grdDay, 1, 0)
+            DirectCast(frmMain.Controls.Find("dtpBellStartTime", True)(0), DateTimePicker).Value = Today.AddHours(23)
+            ClickCell(grdDay, 2, 0)
+            DirectCast(frmMain.Controls.Find("nudRingSeconds", True)(0), NumericUpDown).Value = 6
+            ClickCell(grdDay, 3, 0)
+            DirectCast(frmMain.Controls.Find("btnDaySave", True)(0), Button).PerformClick()
+
+            Assert.Equal("The iBell - Controller Plus window was not found." & vbCrLf & "Please ensure the iBell Controller program is running.", objRoot.Messages(0))
+            Assert.Equal("The bell timetable on " & Today.ToString("d") & " is saved in database.", objRoot.Messages(1))
+            Dim objKey As New DayBellData
+            objKey.BellDate = Today
+            Assert.Equal("Assembly@" & Today.AddHours(23).ToString("h:mm tt") & "^6|", New clsDataSource().GetDayBellData(objKey).BellSettings)
+            frmMain.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheSchoolSettingsOpenOnThisYearAndCloseWithNothingToSave()
         Using objRoot As New TestRoot(True)
