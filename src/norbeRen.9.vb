@@ -130,7 +130,7 @@ Partial Class norbeRen
             ' changed, when the value actually differs.
             If Me.MyDataGridViewDay.Rows(objDayBell.CellInfo.CurrentRowNumber).Cells(2).Value <> nudRingSeconds.Value.ToString Then
                 Dim iCurRowIndex As Integer = Me.MyDataGridViewDay.CurrentRow.Index
-                Me.MyDataGridViewDay.Rows(objDayBell.CellInfo.CurrentRowNumber).Cells(2).Value = nudRingSeconds.Value
+                Me.MyDataGridViewDay.Rows(objDayBell.CellInfo.CurrentRowNumber).Cells(2).Value = nudRingSeconds.Value.ToString
                 objDayBell.CellInfo.RowNumberInChange = objDayBell.CellInfo.CurrentRowNumber 'This line and following line is used to highlight changed cells. 
                 objDayBell.IsChanged = True
                 btnDayCancel.Enabled = True
@@ -230,7 +230,7 @@ Partial Class norbeRen
                 Else
                     nudRingPauseSec.Value = 1
                 End If
-                dgvAlarmPattern(intColumnIndex, intRowIndex).Value = nudRingPauseSec.Value
+                dgvAlarmPattern(intColumnIndex, intRowIndex).Value = nudRingPauseSec.Value.ToString
             Else
                 nudRingPauseSec.Value = dgvAlarmPattern(intColumnIndex, intRowIndex).Value
             End If

@@ -129,6 +129,32 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
+    ''' </summary>
+    <Fact>
+    Public Sub ADrillSavedOnTheDrillsTabIsScheduled()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim objData As New clsDataSource
+            Assert.True(objData.SaveEmergencyAlarm("Fire", "2+1|#1", True))
+            Assert.True(objData.SaveEmergencyAlarm("All Clear", "2+1|#0", True))
+            Dim dtDay As New Date(Today.Year + 1, 3, 3)
+
+            ClickOnTab(frmMain, "tbDrills", "btnNewDrill")
+            DirectCast(frmMain.Controls.Find("dtpDrillDate", True)(0), DateTimePicker).Value = dtDay
+            DirectCast(frmMain.Controls.Find("dtpDrillStart", True)(0), DateTimePicker).Value = dtDay.AddHours(10)
+            DirectCast(frmMain.Controls.Find("dtpDrillEnd", True)(0), DateTimePicker).Value = dtDay.AddHours(10.25)
+            DirectCast(frmMain.Controls.Find("cmboxAlarmNameForDrill", True)(0), ComboBox).SelectedItem = "Fire"
+            DirectCast(frmMain.Controls.Find("cmboxAllClearNameForDrill", True)(0), ComboBox).SelectedItem = "All Clear"
+            DirectCast(frmMain.Controls.Find("btnSaveDayDrill", True)(0), Button).PerformClick()
+
+            Assert.Equal(New List(Of String) From {"Saving done."}, objRoot.Messages)
+            Assert.NotNull(objData.GetDrillRowByDate(dtDay, True))
+            frmMain.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheSchoolSettingsOpenOnThisYearAndCloseWithNothingToSave()
         Using objRoot As New TestRoot(True)

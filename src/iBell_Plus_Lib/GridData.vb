@@ -7,13 +7,13 @@ Namespace Global.iBell_Plus_Lib
     Public Class DayGridData
         Private strName As String
         Private strStart As String
-        Private objDuration As Object
+        Private strDuration As String
         Private strConfirm As String
 
         Public Sub New()
             strName = ""
             strStart = ""
-            objDuration = ""
+            strDuration = ""
             strConfirm = ""
         End Sub
 
@@ -40,14 +40,14 @@ Namespace Global.iBell_Plus_Lib
             End Set
         End Property
         ''' <summary>
-        ''' Ring seconds: text, or the number the ring seconds box puts in the grid
+        ''' Ring seconds as text
         ''' </summary>
-        Public Property Duration() As Object
+        Public Property Duration() As String
             Get
-                Return objDuration
+                Return strDuration
             End Get
-            Set(ByVal value As Object)
-                objDuration = value
+            Set(ByVal value As String)
+                strDuration = value
             End Set
         End Property
         ''' <summary>
