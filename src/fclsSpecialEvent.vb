@@ -378,9 +378,9 @@ Public Class fclsSpecialEvent
                     End If
                 End If
 
-                Me.DialogResult = Windows.Forms.DialogResult.OK
                 ' Lets the Closing handler skip the discard prompt.
                 blnOK = True
+                Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
                 ' None keeps the dialog open so the user can correct the settings.
                 Me.DialogResult = Windows.Forms.DialogResult.None

@@ -130,6 +130,40 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The special event job: three bells ten minutes apart join today's timetable as "#1" rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ASpecialEventAddsItsBellsToTodaysTimetable()
+        Using objRoot As New TestRoot(True)
+            Dim dtStart As Date = Today.AddHours(22)
+            Dim intStep As Integer = 0
+            objRoot.DialogHandler = Sub(frmEvent)
+                                        intStep += 1
+                                        If intStep = 1 Then
+                                            frmEvent.Controls.Find("txtboxTitle", True)(0).Text = "Exam"
+                                            DirectCast(frmEvent.Controls.Find("dtpBellStartTime", True)(0), DateTimePicker).Value = dtStart
+                                            DirectCast(frmEvent.Controls.Find("nudBellNum", True)(0), NumericUpDown).Value = 3
+                                            DirectCast(frmEvent.Controls.Find("nudIntervalMin", True)(0), NumericUpDown).Value = 10
+                                        ElseIf intStep = 2 Then
+                                            DirectCast(frmEvent.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                        End If
+                                    End Sub
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            ClickCell(frmMain.Controls.Find("MyDataGridViewDay", True)(0), 0, 0)
+            frmMain.Controls.Find("cmboxBellTitle", True)(0).Text = "Special Event"
+
+            Assert.Contains("Special Bell Settings has been saved in database", objRoot.Messages)
+            Dim objKey As New DayBellData
+            objKey.BellDate = Today
+            Dim strBells As String = New clsDataSource().GetDayBellData(objKey).BellSettings
+            Assert.StartsWith("#1-1 Exam@" & dtStart.ToString("h:mm tt") & "^", strBells)
+            Assert.Equal(4, Split(strBells, "|").Length)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
     ''' </summary>
     <Fact>
