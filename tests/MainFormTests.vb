@@ -164,6 +164,42 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The Year tab job: a template day applied to next year reaches the school days of its term.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateAppliedOnTheYearTabFillsTheYearsTerms()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim objData As New clsDataSource
+            Dim dtStart As New Date(Today.Year + 1, 2, 1)
+            Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
+            Assert.True(objData.SaveTerms(ltTerms, "1_"))
+            Dim objTemplate As New TemplateData
+            objTemplate.Name = "Normal"
+            objTemplate.Settings = "Start@8:30 a.m.^5|"
+            Assert.True(objData.SaveTemplate(objTemplate))
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
+            DirectCast(frmMain.Controls.Find("rdbtnNextYear", True)(0), RadioButton).PerformClick()
+            Dim lstTemplates As ListBox = frmMain.Controls.Find("lstboxYearTemplateList", True)(0)
+            lstTemplates.SelectedItem = "Normal"
+            GetType(ListBox).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lstTemplates, New Object() {EventArgs.Empty})
+            DirectCast(frmMain.Controls.Find("btnApplyYearTemplate", True)(0), Button).PerformClick()
+            Dim dtWait As Date = Now.AddSeconds(10)
+            Do While ControlText(frmMain, "lblApplyTemplateMessage") = "Applying..." And Now < dtWait
+                Application.DoEvents()
+            Loop
+
+            Assert.Equal("Applied", ControlText(frmMain, "lblApplyTemplateMessage"))
+            Assert.Equal("Normal", ControlText(frmMain, "txtTemplateApplied"))
+            Dim objKey As New DayBellData
+            objKey.BellDate = dtStart.AddDays(1)
+            Assert.Equal("Start@8:30 a.m.^5|", objData.GetDayBellData(objKey).BellSettings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
     ''' </summary>
     <Fact>
