@@ -361,6 +361,46 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The user account job: the administrator creates an alarm user in the system settings.
+    ''' </summary>
+    <Fact>
+    Public Sub TheAdministratorCreatesAUserAccountInTheSystemSettings()
+        Using objRoot As New TestRoot(True)
+            Dim intStep As Integer = 0
+            objRoot.DialogHandler = Sub(frmDialog)
+                                        If frmDialog.Name = "fclsUserAccount" Then
+                                            frmDialog.Controls.Find("txtboxUsername", True)(0).Text = "office"
+                                            DirectCast(frmDialog.Controls.Find("rdbtnAlarmUser", True)(0), RadioButton).Checked = True
+                                            frmDialog.Controls.Find("txtboxPassword", True)(0).Text = "bell1"
+                                            frmDialog.Controls.Find("txtboxRetypedPassword", True)(0).Text = "bell1"
+                                            DirectCast(frmDialog.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                            Return
+                                        End If
+                                        intStep += 1
+                                        Select Case intStep
+                                            Case 1
+                                                frmDialog.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
+                                                frmDialog.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
+                                                DirectCast(frmDialog.Controls.Find("btnLogin", True)(0), Button).PerformClick()
+                                            Case 2
+                                                DirectCast(frmDialog.Controls.Find("btnCreateAccount", True)(0), Button).PerformClick()
+                                            Case Else
+                                                frmDialog.DialogResult = DialogResult.Cancel
+                                        End Select
+                                    End Sub
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSystemSettings")
+
+            Assert.Contains("User account for office was saved.", objRoot.Messages)
+            Dim objUser As User = New clsDataSource().GetUserList().Find(Function(u) u.Username = "office")
+            Assert.Equal(2, objUser.UserType)
+            Assert.Equal("bell1", objUser.Password)
+            frmMain.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheLoginRefusesAWrongPasswordAndTheProgramCloses()
         Using objRoot As New TestRoot(True)
