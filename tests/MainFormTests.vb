@@ -200,6 +200,34 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' Replacing today's timetable with a template day, from a right click on the grid's corner.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateDayAppliedToTodayReplacesItsTimetable()
+        Using objRoot As New TestRoot(True)
+            objRoot.DialogHandler = Sub(frmApply)
+                                        DirectCast(frmApply.Controls.Find("cmboxNameList", True)(0), ComboBox).SelectedItem = "Normal"
+                                        DirectCast(frmApply.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                    End Sub
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim objTemplate As New TemplateData
+            objTemplate.Name = "Normal"
+            objTemplate.Settings = "Start@11:30 p.m.^5|"
+            Assert.True(New clsDataSource().SaveTemplate(objTemplate))
+            Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
+
+            ' Mono's grid raises no cell event for its top-left corner, so the handler is called as
+            ' Windows calls it.
+            GetType(norbeRen).GetMethod("MyDataGridViewDay_CellMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(frmMain, New Object() {grdDay, New DataGridViewCellMouseEventArgs(-1, -1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+
+            Assert.Contains("Template Daily Bell Timetable has been applied to database.", objRoot.Messages)
+            Assert.Equal("Start", grdDay(0, 0).Value)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
     ''' </summary>
     <Fact>
