@@ -228,6 +228,37 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The template week job: a week made on the Template tab from a saved template day is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateWeekMadeOnTheTemplateTabIsSaved()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim objTemplate As New TemplateData
+            objTemplate.Name = "Normal"
+            objTemplate.Settings = "Start@8:30 a.m.^5|"
+            Assert.True(objData.SaveTemplate(objTemplate))
+            Dim intDayID As Integer = objData.GetTemplateDataList(1)(0).ID
+            objRoot.Answer = DialogResult.Yes
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            DirectCast(frmMain.Controls.Find("rdbtnWeek", True)(0), RadioButton).Checked = True
+            Dim cmbName As ComboBox = frmMain.Controls.Find("cmboxTemplateName", True)(0)
+            cmbName.Text = "Week A"
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(cmbName, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            ClickCell(frmMain.Controls.Find("MyTemplateWeekDataGridView", True)(0), 0, 0)
+            DirectCast(frmMain.Controls.Find("cmboxDayListOnWeekGrid", True)(0), ComboBox).SelectedItem = "Normal"
+            DirectCast(frmMain.Controls.Find("btnTemplateSave", True)(0), Button).PerformClick()
+
+            Dim objWeek As TemplateData = objData.GetTemplateDataList(2).Find(Function(t) t.Name = "Week A")
+            Assert.Equal(intDayID & "_-1_-1_-1_-1_-1_-1_", objWeek.Settings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
     ''' </summary>
     <Fact>
