@@ -259,6 +259,27 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The alarm job: the Fire alarm's bell pattern is set on the Alarms tab and saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAlarmPatternSetOnTheAlarmsTabIsSaved()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim grdPattern As DataGridView = frmMain.Controls.Find("dgvAlarmPattern", True)(0)
+
+            DirectCast(frmMain.Controls.Find("lstboxAlarmAndAllClearNames", True)(0), ListBox).SelectedItem = "Fire"
+            ClickOnTab(frmMain, "tbAlarms", "btnViewAlarmDetails")
+            ClickCell(grdPattern, 0, 0)
+            ClickCell(grdPattern, 1, 0)
+            DirectCast(frmMain.Controls.Find("btnSaveAlarmSettings", True)(0), Button).PerformClick()
+
+            Assert.Contains("Saving done.", objRoot.Messages)
+            Assert.Equal("2+1|#0", New clsDataSource().GetAlarmRowByNameAndType("Fire", True)("Alarm_Pattern"))
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
     ''' </summary>
     <Fact>
