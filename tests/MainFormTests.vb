@@ -280,6 +280,41 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The Term tab job: a template day applied to a whole term from the term grid's corner.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateDayAppliedOnTheTermGridFillsTheTerm()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim dtStart As New Date(Today.Year + 1, 2, 1)
+            Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
+            Assert.True(objData.SaveTerms(ltTerms, "1_"))
+            Dim objTemplate As New TemplateData
+            objTemplate.Name = "Normal"
+            objTemplate.Settings = "Start@8:30 a.m.^5|"
+            Assert.True(objData.SaveTemplate(objTemplate))
+            objRoot.DialogHandler = Sub(frmApply)
+                                        DirectCast(frmApply.Controls.Find("rdbtnDay", True)(0), RadioButton).PerformClick()
+                                        DirectCast(frmApply.Controls.Find("cmboxName", True)(0), ComboBox).SelectedItem = "Normal"
+                                        DirectCast(frmApply.Controls.Find("btnApply", True)(0), Button).PerformClick()
+                                    End Sub
+
+            ClickOnTab(frmMain, "tbSemester", "btnThisOrNextYear")
+            ' Mono's grid raises no cell event for its top-left corner, so the handler is called as
+            ' Windows calls it.
+            GetType(norbeRen).GetMethod("MyDataGridViewSemester_CellMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(frmMain, New Object() {frmMain.Controls.Find("MyDataGridViewSemester", True)(0), New DataGridViewCellMouseEventArgs(-1, -1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+
+            Assert.Contains("The template has been applied to this term.", objRoot.Messages)
+            Dim objKey As New DayBellData
+            objKey.BellDate = dtStart.AddDays(29)
+            Assert.Equal("Start@8:30 a.m.^5|", objData.GetDayBellData(objKey).BellSettings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
     ''' </summary>
     <Fact>
