@@ -23,6 +23,16 @@ Public Class MainFormTests
     End Function
 
     ''' <summary>
+    ''' Saves the template day "Normal" with the given bells.
+    ''' </summary>
+    Private Sub SaveTemplateDayNormal(ByVal strBells As String)
+        Dim objTemplate As New TemplateData
+        objTemplate.Name = "Normal"
+        objTemplate.Settings = strBells
+        Assert.True(New clsDataSource().SaveTemplate(objTemplate))
+    End Sub
+
+    ''' <summary>
     ''' Clicks a button on one of the main form's tabs, as a user would after choosing the tab.
     ''' </summary>
     Private Sub ClickOnTab(ByVal frmMain As Form, ByVal strTab As String, ByVal strButton As String)
@@ -174,10 +184,7 @@ Public Class MainFormTests
             Dim dtStart As New Date(Today.Year + 1, 2, 1)
             Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
             Assert.True(objData.SaveTerms(ltTerms, "1_"))
-            Dim objTemplate As New TemplateData
-            objTemplate.Name = "Normal"
-            objTemplate.Settings = "Start@8:30 a.m.^5|"
-            Assert.True(objData.SaveTemplate(objTemplate))
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
 
             DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
             DirectCast(frmMain.Controls.Find("rdbtnNextYear", True)(0), RadioButton).PerformClick()
@@ -210,10 +217,7 @@ Public Class MainFormTests
                                         DirectCast(frmApply.Controls.Find("btnOK", True)(0), Button).PerformClick()
                                     End Sub
             Dim frmMain As Form = StartLicensed(objRoot)
-            Dim objTemplate As New TemplateData
-            objTemplate.Name = "Normal"
-            objTemplate.Settings = "Start@11:30 p.m.^5|"
-            Assert.True(New clsDataSource().SaveTemplate(objTemplate))
+            SaveTemplateDayNormal("Start@11:30 p.m.^5|")
             Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
 
             ' Mono's grid raises no cell event for its top-left corner, so the handler is called as
@@ -235,10 +239,7 @@ Public Class MainFormTests
         Using objRoot As New TestRoot(True)
             Dim objData As New clsDataSource
             Dim frmMain As Form = StartLicensed(objRoot)
-            Dim objTemplate As New TemplateData
-            objTemplate.Name = "Normal"
-            objTemplate.Settings = "Start@8:30 a.m.^5|"
-            Assert.True(objData.SaveTemplate(objTemplate))
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             Dim intDayID As Integer = objData.GetTemplateDataList(1)(0).ID
             objRoot.Answer = DialogResult.Yes
 
@@ -290,10 +291,7 @@ Public Class MainFormTests
             Dim dtStart As New Date(Today.Year + 1, 2, 1)
             Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
             Assert.True(objData.SaveTerms(ltTerms, "1_"))
-            Dim objTemplate As New TemplateData
-            objTemplate.Name = "Normal"
-            objTemplate.Settings = "Start@8:30 a.m.^5|"
-            Assert.True(objData.SaveTemplate(objTemplate))
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.DialogHandler = Sub(frmApply)
                                         DirectCast(frmApply.Controls.Find("rdbtnDay", True)(0), RadioButton).PerformClick()
                                         DirectCast(frmApply.Controls.Find("cmboxName", True)(0), ComboBox).SelectedItem = "Normal"
@@ -310,6 +308,54 @@ Public Class MainFormTests
             Dim objKey As New DayBellData
             objKey.BellDate = dtStart.AddDays(29)
             Assert.Equal("Start@8:30 a.m.^5|", objData.GetDayBellData(objKey).BellSettings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The rename job: a template day renamed on the Template tab keeps its timetable.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateDayRenamedOnTheTemplateTabKeepsItsTimetable()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
+            objRoot.DialogHandler = Sub(frmRename)
+                                        frmRename.Controls.Find("txtboxName", True)(0).Text = "Regular"
+                                        DirectCast(frmRename.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                    End Sub
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            DirectCast(frmMain.Controls.Find("rdbtnWeek", True)(0), RadioButton).Checked = True
+            DirectCast(frmMain.Controls.Find("rdbtnDay", True)(0), RadioButton).Checked = True
+            ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
+            DirectCast(frmMain.Controls.Find("btnTemplateRenameAs", True)(0), Button).PerformClick()
+
+            Assert.Contains("Rename As Regular - done.", objRoot.Messages)
+            Assert.Equal("Start@8:30 a.m.^5|", objData.GetTemplateDataList(1).Find(Function(t) t.Name = "Regular").Settings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The delete job: a template day deleted on the Template tab is gone from the database.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateDayDeletedOnTheTemplateTabIsGone()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
+            objRoot.Answer = DialogResult.Yes
+
+            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            DirectCast(frmMain.Controls.Find("rdbtnWeek", True)(0), RadioButton).Checked = True
+            DirectCast(frmMain.Controls.Find("rdbtnDay", True)(0), RadioButton).Checked = True
+            ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
+            DirectCast(frmMain.Controls.Find("btnTemplateDelete", True)(0), Button).PerformClick()
+
+            Assert.Empty(objData.GetTemplateDataList(1))
             frmMain.Close()
         End Using
     End Sub
@@ -449,10 +495,7 @@ Public Class MainFormTests
     Public Sub EnteringTheYearTabListsTheTemplateDaysSavedSinceStart()
         Using objRoot As New TestRoot(True)
             Dim frmMain As Form = StartLicensed(objRoot)
-            Dim objTemplate As New TemplateData
-            objTemplate.Name = "Normal"
-            objTemplate.Settings = "Start@8:30 a.m.^5|"
-            Assert.True(New clsDataSource().SaveTemplate(objTemplate))
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
 
             DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
 
