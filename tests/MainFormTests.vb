@@ -22,6 +22,23 @@ Public Class MainFormTests
         Return frmMain
     End Function
 
+    Private Function FindControl(Of T As Control)(ByVal ctlParent As Control, ByVal strName As String) As T
+        Return DirectCast(ctlParent.Controls.Find(strName, True)(0), T)
+    End Function
+
+    Private Sub ClickButton(ByVal ctlParent As Control, ByVal strName As String)
+        FindControl(Of Button)(ctlParent, strName).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Logs in to the system settings dialog with the first password of a new install.
+    ''' </summary>
+    Private Sub LogInAsAdministrator(ByVal frmSettings As Form)
+        frmSettings.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
+        frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
+        ClickButton(frmSettings, "btnLogin")
+    End Sub
+
     ''' <summary>
     ''' Saves the template day "Normal" with the given bells.
     ''' </summary>
@@ -36,7 +53,7 @@ Public Class MainFormTests
     ''' Clicks a button on one of the main form's tabs, as a user would after choosing the tab.
     ''' </summary>
     Private Sub ClickOnTab(ByVal frmMain As Form, ByVal strTab As String, ByVal strButton As String)
-        DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find(strTab, True)(0)
+        FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find(strTab, True)(0)
         DirectCast(frmMain.Controls.Find(strButton, True)(0), Button).PerformClick()
     End Sub
 
@@ -63,7 +80,7 @@ Public Class MainFormTests
             Assert.Equal(Today.Year & " school year is undefined.", ControlText(frmMain, "txtboxTerm"))
             Assert.Equal("Year " & Today.Year, ControlText(frmMain, "rdbtnThisYear"))
             Assert.Equal("Electric Bell", ControlText(frmMain, "txtBoxBellDeviceType"))
-            Assert.Equal(3, DirectCast(frmMain.Controls.Find("lstboxAlarmAndAllClearNames", True)(0), ListBox).Items.Count)
+            Assert.Equal(3, FindControl(Of ListBox)(frmMain, "lstboxAlarmAndAllClearNames").Items.Count)
             frmMain.Close()
         End Using
     End Sub
@@ -80,13 +97,11 @@ Public Class MainFormTests
                                         intStep += 1
                                         Select Case intStep
                                             Case 1
-                                                frmSettings.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
-                                                frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
-                                                DirectCast(frmSettings.Controls.Find("btnLogin", True)(0), Button).PerformClick()
+                                                LogInAsAdministrator(frmSettings)
                                             Case 2
-                                                DirectCast(frmSettings.Controls.Find("rdbtnAudioSpeaker", True)(0), RadioButton).PerformClick()
+                                                FindControl(Of RadioButton)(frmSettings, "rdbtnAudioSpeaker").PerformClick()
                                             Case 3
-                                                DirectCast(frmSettings.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                                ClickButton(frmSettings, "btnSave")
                                             Case Else
                                                 frmSettings.DialogResult = DialogResult.Cancel
                                         End Select
@@ -124,11 +139,11 @@ Public Class MainFormTests
             ClickCell(grdDay, 0, 0)
             frmMain.Controls.Find("cmboxBellTitle", True)(0).Text = "Assembly"
             ClickCell(grdDay, 1, 0)
-            DirectCast(frmMain.Controls.Find("dtpBellStartTime", True)(0), DateTimePicker).Value = Today.AddHours(23)
+            FindControl(Of DateTimePicker)(frmMain, "dtpBellStartTime").Value = Today.AddHours(23)
             ClickCell(grdDay, 2, 0)
-            DirectCast(frmMain.Controls.Find("nudRingSeconds", True)(0), NumericUpDown).Value = 6
+            FindControl(Of NumericUpDown)(frmMain, "nudRingSeconds").Value = 6
             ClickCell(grdDay, 3, 0)
-            DirectCast(frmMain.Controls.Find("btnDaySave", True)(0), Button).PerformClick()
+            ClickButton(frmMain, "btnDaySave")
 
             Assert.Equal("The iBell - Controller Plus window was not found." & vbCrLf & "Please ensure the iBell Controller program is running.", objRoot.Messages(0))
             Assert.Equal("The bell timetable on " & Today.ToString("d") & " is saved in database.", objRoot.Messages(1))
@@ -151,11 +166,11 @@ Public Class MainFormTests
                                         intStep += 1
                                         If intStep = 1 Then
                                             frmEvent.Controls.Find("txtboxTitle", True)(0).Text = "Exam"
-                                            DirectCast(frmEvent.Controls.Find("dtpBellStartTime", True)(0), DateTimePicker).Value = dtStart
-                                            DirectCast(frmEvent.Controls.Find("nudBellNum", True)(0), NumericUpDown).Value = 3
-                                            DirectCast(frmEvent.Controls.Find("nudIntervalMin", True)(0), NumericUpDown).Value = 10
+                                            FindControl(Of DateTimePicker)(frmEvent, "dtpBellStartTime").Value = dtStart
+                                            FindControl(Of NumericUpDown)(frmEvent, "nudBellNum").Value = 3
+                                            FindControl(Of NumericUpDown)(frmEvent, "nudIntervalMin").Value = 10
                                         ElseIf intStep = 2 Then
-                                            DirectCast(frmEvent.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                            ClickButton(frmEvent, "btnOK")
                                         End If
                                     End Sub
             Dim frmMain As Form = StartLicensed(objRoot)
@@ -186,12 +201,12 @@ Public Class MainFormTests
             Assert.True(objData.SaveTerms(ltTerms, "1_"))
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
-            DirectCast(frmMain.Controls.Find("rdbtnNextYear", True)(0), RadioButton).PerformClick()
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnNextYear").PerformClick()
             Dim lstTemplates As ListBox = frmMain.Controls.Find("lstboxYearTemplateList", True)(0)
             lstTemplates.SelectedItem = "Normal"
             GetType(ListBox).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lstTemplates, New Object() {EventArgs.Empty})
-            DirectCast(frmMain.Controls.Find("btnApplyYearTemplate", True)(0), Button).PerformClick()
+            ClickButton(frmMain, "btnApplyYearTemplate")
             Dim dtWait As Date = Now.AddSeconds(10)
             Do While ControlText(frmMain, "lblApplyTemplateMessage") = "Applying..." And Now < dtWait
                 Application.DoEvents()
@@ -213,8 +228,8 @@ Public Class MainFormTests
     Public Sub ATemplateDayAppliedToTodayReplacesItsTimetable()
         Using objRoot As New TestRoot(True)
             objRoot.DialogHandler = Sub(frmApply)
-                                        DirectCast(frmApply.Controls.Find("cmboxNameList", True)(0), ComboBox).SelectedItem = "Normal"
-                                        DirectCast(frmApply.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                        FindControl(Of ComboBox)(frmApply, "cmboxNameList").SelectedItem = "Normal"
+                                        ClickButton(frmApply, "btnOK")
                                     End Sub
             Dim frmMain As Form = StartLicensed(objRoot)
             SaveTemplateDayNormal("Start@11:30 p.m.^5|")
@@ -243,15 +258,15 @@ Public Class MainFormTests
             Dim intDayID As Integer = objData.GetTemplateDataList(1)(0).ID
             objRoot.Answer = DialogResult.Yes
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            DirectCast(frmMain.Controls.Find("rdbtnWeek", True)(0), RadioButton).Checked = True
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
             Dim cmbName As ComboBox = frmMain.Controls.Find("cmboxTemplateName", True)(0)
             cmbName.Text = "Week A"
             GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                 .Invoke(cmbName, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
             ClickCell(frmMain.Controls.Find("MyTemplateWeekDataGridView", True)(0), 0, 0)
-            DirectCast(frmMain.Controls.Find("cmboxDayListOnWeekGrid", True)(0), ComboBox).SelectedItem = "Normal"
-            DirectCast(frmMain.Controls.Find("btnTemplateSave", True)(0), Button).PerformClick()
+            FindControl(Of ComboBox)(frmMain, "cmboxDayListOnWeekGrid").SelectedItem = "Normal"
+            ClickButton(frmMain, "btnTemplateSave")
 
             Dim objWeek As TemplateData = objData.GetTemplateDataList(2).Find(Function(t) t.Name = "Week A")
             Assert.Equal(intDayID & "_-1_-1_-1_-1_-1_-1_", objWeek.Settings)
@@ -268,11 +283,11 @@ Public Class MainFormTests
             Dim frmMain As Form = StartLicensed(objRoot)
             Dim grdPattern As DataGridView = frmMain.Controls.Find("dgvAlarmPattern", True)(0)
 
-            DirectCast(frmMain.Controls.Find("lstboxAlarmAndAllClearNames", True)(0), ListBox).SelectedItem = "Fire"
+            FindControl(Of ListBox)(frmMain, "lstboxAlarmAndAllClearNames").SelectedItem = "Fire"
             ClickOnTab(frmMain, "tbAlarms", "btnViewAlarmDetails")
             ClickCell(grdPattern, 0, 0)
             ClickCell(grdPattern, 1, 0)
-            DirectCast(frmMain.Controls.Find("btnSaveAlarmSettings", True)(0), Button).PerformClick()
+            ClickButton(frmMain, "btnSaveAlarmSettings")
 
             Assert.Contains("Saving done.", objRoot.Messages)
             Assert.Equal("2+1|#0", New clsDataSource().GetAlarmRowByNameAndType("Fire", True)("Alarm_Pattern"))
@@ -293,9 +308,9 @@ Public Class MainFormTests
             Assert.True(objData.SaveTerms(ltTerms, "1_"))
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.DialogHandler = Sub(frmApply)
-                                        DirectCast(frmApply.Controls.Find("rdbtnDay", True)(0), RadioButton).PerformClick()
-                                        DirectCast(frmApply.Controls.Find("cmboxName", True)(0), ComboBox).SelectedItem = "Normal"
-                                        DirectCast(frmApply.Controls.Find("btnApply", True)(0), Button).PerformClick()
+                                        FindControl(Of RadioButton)(frmApply, "rdbtnDay").PerformClick()
+                                        FindControl(Of ComboBox)(frmApply, "cmboxName").SelectedItem = "Normal"
+                                        ClickButton(frmApply, "btnApply")
                                     End Sub
 
             ClickOnTab(frmMain, "tbSemester", "btnThisOrNextYear")
@@ -323,14 +338,14 @@ Public Class MainFormTests
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.DialogHandler = Sub(frmRename)
                                         frmRename.Controls.Find("txtboxName", True)(0).Text = "Regular"
-                                        DirectCast(frmRename.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                        ClickButton(frmRename, "btnSave")
                                     End Sub
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            DirectCast(frmMain.Controls.Find("rdbtnWeek", True)(0), RadioButton).Checked = True
-            DirectCast(frmMain.Controls.Find("rdbtnDay", True)(0), RadioButton).Checked = True
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
+            FindControl(Of RadioButton)(frmMain, "rdbtnDay").Checked = True
             ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
-            DirectCast(frmMain.Controls.Find("btnTemplateRenameAs", True)(0), Button).PerformClick()
+            ClickButton(frmMain, "btnTemplateRenameAs")
 
             Assert.Contains("Rename As Regular - done.", objRoot.Messages)
             Assert.Equal("Start@8:30 a.m.^5|", objData.GetTemplateDataList(1).Find(Function(t) t.Name = "Regular").Settings)
@@ -349,11 +364,11 @@ Public Class MainFormTests
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.Answer = DialogResult.Yes
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            DirectCast(frmMain.Controls.Find("rdbtnWeek", True)(0), RadioButton).Checked = True
-            DirectCast(frmMain.Controls.Find("rdbtnDay", True)(0), RadioButton).Checked = True
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
+            FindControl(Of RadioButton)(frmMain, "rdbtnDay").Checked = True
             ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
-            DirectCast(frmMain.Controls.Find("btnTemplateDelete", True)(0), Button).PerformClick()
+            ClickButton(frmMain, "btnTemplateDelete")
 
             Assert.Empty(objData.GetTemplateDataList(1))
             frmMain.Close()
@@ -373,12 +388,12 @@ Public Class MainFormTests
             Dim dtDay As New Date(Today.Year + 1, 3, 3)
 
             ClickOnTab(frmMain, "tbDrills", "btnNewDrill")
-            DirectCast(frmMain.Controls.Find("dtpDrillDate", True)(0), DateTimePicker).Value = dtDay
-            DirectCast(frmMain.Controls.Find("dtpDrillStart", True)(0), DateTimePicker).Value = dtDay.AddHours(10)
-            DirectCast(frmMain.Controls.Find("dtpDrillEnd", True)(0), DateTimePicker).Value = dtDay.AddHours(10.25)
-            DirectCast(frmMain.Controls.Find("cmboxAlarmNameForDrill", True)(0), ComboBox).SelectedItem = "Fire"
-            DirectCast(frmMain.Controls.Find("cmboxAllClearNameForDrill", True)(0), ComboBox).SelectedItem = "All Clear"
-            DirectCast(frmMain.Controls.Find("btnSaveDayDrill", True)(0), Button).PerformClick()
+            FindControl(Of DateTimePicker)(frmMain, "dtpDrillDate").Value = dtDay
+            FindControl(Of DateTimePicker)(frmMain, "dtpDrillStart").Value = dtDay.AddHours(10)
+            FindControl(Of DateTimePicker)(frmMain, "dtpDrillEnd").Value = dtDay.AddHours(10.25)
+            FindControl(Of ComboBox)(frmMain, "cmboxAlarmNameForDrill").SelectedItem = "Fire"
+            FindControl(Of ComboBox)(frmMain, "cmboxAllClearNameForDrill").SelectedItem = "All Clear"
+            ClickButton(frmMain, "btnSaveDayDrill")
 
             Assert.Equal(New List(Of String) From {"Saving done."}, objRoot.Messages)
             Assert.NotNull(objData.GetDrillRowByDate(dtDay, True))
@@ -416,15 +431,15 @@ Public Class MainFormTests
                                         intStep += 1
                                         Select Case intStep
                                             Case 1
-                                                DirectCast(frmSchool.Controls.Find("rdbtnNextSchoolYear", True)(0), RadioButton).PerformClick()
+                                                FindControl(Of RadioButton)(frmSchool, "rdbtnNextSchoolYear").PerformClick()
                                             Case 2
-                                                DirectCast(frmSchool.Controls.Find("cmboxTermNumberList", True)(0), ComboBox).SelectedIndex = 1
-                                                DirectCast(frmSchool.Controls.Find("dtPickerTermStartDate", True)(0), DateTimePicker).Value = dtStart
-                                                DirectCast(frmSchool.Controls.Find("dtPickerTermEndDate", True)(0), DateTimePicker).Value = dtStart.AddDays(60)
+                                                FindControl(Of ComboBox)(frmSchool, "cmboxTermNumberList").SelectedIndex = 1
+                                                FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermStartDate").Value = dtStart
+                                                FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermEndDate").Value = dtStart.AddDays(60)
                                             Case 3
-                                                DirectCast(frmSchool.Controls.Find("btnSetOneTerm", True)(0), Button).PerformClick()
+                                                ClickButton(frmSchool, "btnSetOneTerm")
                                             Case 4
-                                                DirectCast(frmSchool.Controls.Find("btnSaveTerms", True)(0), Button).PerformClick()
+                                                ClickButton(frmSchool, "btnSaveTerms")
                                             Case Else
                                                 frmSchool.DialogResult = DialogResult.Cancel
                                         End Select
@@ -452,13 +467,13 @@ Public Class MainFormTests
                                         intStep += 1
                                         Select Case intStep
                                             Case 1
-                                                DirectCast(frmSchool.Controls.Find("rdbtnHolidayNextYear", True)(0), RadioButton).PerformClick()
+                                                FindControl(Of RadioButton)(frmSchool, "rdbtnHolidayNextYear").PerformClick()
                                             Case 2
                                                 frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Show Day"
-                                                DirectCast(frmSchool.Controls.Find("dtpckrHolidayDate", True)(0), DateTimePicker).Value = dtHoliday
-                                                DirectCast(frmSchool.Controls.Find("btnSetOneHoliday", True)(0), Button).PerformClick()
+                                                FindControl(Of DateTimePicker)(frmSchool, "dtpckrHolidayDate").Value = dtHoliday
+                                                ClickButton(frmSchool, "btnSetOneHoliday")
                                             Case 3
-                                                DirectCast(frmSchool.Controls.Find("btnSaveHolidays", True)(0), Button).PerformClick()
+                                                ClickButton(frmSchool, "btnSaveHolidays")
                                             Case Else
                                                 frmSchool.DialogResult = DialogResult.Cancel
                                         End Select
@@ -497,7 +512,7 @@ Public Class MainFormTests
             Dim frmMain As Form = StartLicensed(objRoot)
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
 
             Dim lstTemplates As ListBox = frmMain.Controls.Find("lstboxYearTemplateList", True)(0)
             Assert.Equal(New Object() {"Normal", "No School Bell Day"}, lstTemplates.Items.Cast(Of Object)().ToArray())
@@ -510,8 +525,8 @@ Public Class MainFormTests
         Using objRoot As New TestRoot(True)
             Dim frmMain As Form = StartLicensed(objRoot)
 
-            DirectCast(frmMain.Controls.Find("tbTabs", True)(0), TabControl).SelectedTab = frmMain.Controls.Find("tbLog", True)(0)
-            DirectCast(frmMain.Controls.Find("cmboxLogFileList", True)(0), ComboBox).SelectedIndex = 0
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbLog", True)(0)
+            FindControl(Of ComboBox)(frmMain, "cmboxLogFileList").SelectedIndex = 0
 
             Dim lstLog As ListBox = frmMain.Controls.Find("lstboxLog", True)(0)
             Assert.Contains(lstLog.Items.Cast(Of String)(), Function(strLine) strLine.StartsWith("BuildDataSource(): 13 tables were loaded"))
@@ -529,20 +544,18 @@ Public Class MainFormTests
             objRoot.DialogHandler = Sub(frmDialog)
                                         If frmDialog.Name = "fclsUserAccount" Then
                                             frmDialog.Controls.Find("txtboxUsername", True)(0).Text = "office"
-                                            DirectCast(frmDialog.Controls.Find("rdbtnAlarmUser", True)(0), RadioButton).Checked = True
+                                            FindControl(Of RadioButton)(frmDialog, "rdbtnAlarmUser").Checked = True
                                             frmDialog.Controls.Find("txtboxPassword", True)(0).Text = "bell1"
                                             frmDialog.Controls.Find("txtboxRetypedPassword", True)(0).Text = "bell1"
-                                            DirectCast(frmDialog.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                                            ClickButton(frmDialog, "btnSave")
                                             Return
                                         End If
                                         intStep += 1
                                         Select Case intStep
                                             Case 1
-                                                frmDialog.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
-                                                frmDialog.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
-                                                DirectCast(frmDialog.Controls.Find("btnLogin", True)(0), Button).PerformClick()
+                                                LogInAsAdministrator(frmDialog)
                                             Case 2
-                                                DirectCast(frmDialog.Controls.Find("btnCreateAccount", True)(0), Button).PerformClick()
+                                                ClickButton(frmDialog, "btnCreateAccount")
                                             Case Else
                                                 frmDialog.DialogResult = DialogResult.Cancel
                                         End Select
@@ -568,7 +581,7 @@ Public Class MainFormTests
             objRoot.DialogHandler = Sub(frmLogin)
                                         frmLogin.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
                                         frmLogin.Controls.Find("txtboxPassword", True)(0).Text = "wrong"
-                                        DirectCast(frmLogin.Controls.Find("btnLogin", True)(0), Button).PerformClick()
+                                        ClickButton(frmLogin, "btnLogin")
                                     End Sub
             Dim frmMain As New norbeRen
             frmMain.Show()
