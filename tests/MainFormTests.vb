@@ -127,6 +127,14 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' Releases the right mouse button over a grid's top-left corner.
+    ''' </summary>
+    Private Sub RightClickCorner(ByVal grdGrid As DataGridView)
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(grdGrid, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0)})
+    End Sub
+
+    ''' <summary>
     ''' The day timetable job: a bell added to today's timetable is saved, after the warning that
     ''' the bell controller is absent.
     ''' </summary>
@@ -235,10 +243,7 @@ Public Class MainFormTests
             SaveTemplateDayNormal("Start@11:30 p.m.^5|")
             Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
 
-            ' Mono's grid raises no cell event for its top-left corner, so the handler is called as
-            ' Windows calls it.
-            GetType(norbeRen).GetMethod("MyDataGridViewDay_CellMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(frmMain, New Object() {grdDay, New DataGridViewCellMouseEventArgs(-1, -1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+            RightClickCorner(grdDay)
 
             Assert.Contains("Template Daily Bell Timetable has been applied to database.", objRoot.Messages)
             Assert.Equal("Start", grdDay(0, 0).Value)
@@ -314,10 +319,7 @@ Public Class MainFormTests
                                     End Sub
 
             ClickOnTab(frmMain, "tbSemester", "btnThisOrNextYear")
-            ' Mono's grid raises no cell event for its top-left corner, so the handler is called as
-            ' Windows calls it.
-            GetType(norbeRen).GetMethod("MyDataGridViewSemester_CellMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(frmMain, New Object() {frmMain.Controls.Find("MyDataGridViewSemester", True)(0), New DataGridViewCellMouseEventArgs(-1, -1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+            RightClickCorner(FindControl(Of DataGridView)(frmMain, "MyDataGridViewSemester"))
 
             Assert.Contains("The template has been applied to this term.", objRoot.Messages)
             Dim objKey As New DayBellData
