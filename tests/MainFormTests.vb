@@ -330,6 +330,45 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' The template term job: a term made on the Template tab from a saved template week, with a
+    ''' blank week inserted before it, is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ATemplateTermMadeOnTheTemplateTabIsSaved()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
+            Dim objWeek As New TemplateData
+            objWeek.Type = TemplateType.Week
+            objWeek.Name = "Week A"
+            objWeek.Settings = objData.GetTemplateDataList(1)(0).ID & "_-1_-1_-1_-1_-1_-1_"
+            Assert.True(objData.SaveTemplate(objWeek))
+            Dim intWeekID As Integer = objData.GetTemplateDataList(2)(0).ID
+            objRoot.Answer = DialogResult.Yes
+
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnTerm").Checked = True
+            Dim cmbName As ComboBox = frmMain.Controls.Find("cmboxTemplateName", True)(0)
+            cmbName.Text = "Term A"
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(cmbName, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
+            FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
+            ' A week inserted before the first from its row header's menu is saved blank.
+            objRoot.DialogHandler = Sub(frmInsert) ClickButton(frmInsert, "btnInsertRow")
+            Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
+            Dim rctHeader As Drawing.Rectangle = grdTerm.GetCellDisplayRectangle(-1, 0, False)
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(grdTerm, New Object() {New MouseEventArgs(MouseButtons.Right, 1, rctHeader.X + 5, rctHeader.Y + 5, 0)})
+            ClickButton(frmMain, "btnTemplateSave")
+
+            Assert.Equal("-1_" & intWeekID & "_", objData.GetTemplateDataList(3).Find(Function(t) t.Name = "Term A").Settings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The rename job: a template day renamed on the Template tab keeps its timetable.
     ''' </summary>
     <Fact>

@@ -181,6 +181,20 @@ Namespace Global.iBell_Plus_Lib
         Private strSun As String
 
         ''' <summary>
+        ''' A blank week row.
+        ''' </summary>
+        Public Sub New()
+            strWeek = ""
+            strMon = ""
+            strTue = ""
+            strWed = ""
+            strThu = ""
+            strFri = ""
+            strSat = ""
+            strSun = ""
+        End Sub
+
+        ''' <summary>
         ''' Template week name
         ''' </summary>
         Public Property Week() As String
