@@ -417,7 +417,7 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' The drill job: a drill of next year, between two saved alarms, is scheduled.
+    ''' The drill jobs: a drill of next year, between two saved alarms, is scheduled, then deleted.
     ''' </summary>
     <Fact>
     Public Sub ADrillSavedOnTheDrillsTabIsScheduled()
@@ -438,6 +438,13 @@ Public Class MainFormTests
 
             Assert.Equal(New List(Of String) From {"Saving done."}, objRoot.Messages)
             Assert.NotNull(objData.GetDrillRowByDate(dtDay, True))
+
+            ' Deleting the day's only drill removes the day's entry.
+            objRoot.Answer = DialogResult.Yes
+            FindControl(Of ListBox)(frmMain, "lstboxDayDrills").SelectedIndex = 0
+            ClickButton(frmMain, "btnDeleteDrill")
+            objData.RefreshDataSetTable("AlarmDrills")
+            Assert.Null(objData.GetDrillRowByDate(dtDay, True))
             frmMain.Close()
         End Using
     End Sub
