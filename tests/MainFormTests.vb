@@ -92,20 +92,9 @@ Public Class MainFormTests
     <Fact>
     Public Sub ASavedDeviceTypeWarnsThatTheControllerIsAbsentAndIsShown()
         Using objRoot As New TestRoot(True)
-            Dim intStep As Integer = 0
-            objRoot.DialogHandler = Sub(frmSettings)
-                                        intStep += 1
-                                        Select Case intStep
-                                            Case 1
-                                                LogInAsAdministrator(frmSettings)
-                                            Case 2
-                                                FindControl(Of RadioButton)(frmSettings, "rdbtnAudioSpeaker").PerformClick()
-                                            Case 3
-                                                ClickButton(frmSettings, "btnSave")
-                                            Case Else
-                                                frmSettings.DialogResult = DialogResult.Cancel
-                                        End Select
-                                    End Sub
+            objRoot.DialogSteps(AddressOf LogInAsAdministrator,
+                                Sub(frmSettings) FindControl(Of RadioButton)(frmSettings, "rdbtnAudioSpeaker").PerformClick(),
+                                Sub(frmSettings) ClickButton(frmSettings, "btnSave"))
             Dim frmMain As Form = StartLicensed(objRoot)
 
             ClickOnTab(frmMain, "tbSettings", "btnManageSystemSettings")
@@ -169,18 +158,13 @@ Public Class MainFormTests
     Public Sub ASpecialEventAddsItsBellsToTodaysTimetable()
         Using objRoot As New TestRoot(True)
             Dim dtStart As Date = Today.AddHours(22)
-            Dim intStep As Integer = 0
-            objRoot.DialogHandler = Sub(frmEvent)
-                                        intStep += 1
-                                        If intStep = 1 Then
-                                            frmEvent.Controls.Find("txtboxTitle", True)(0).Text = "Exam"
-                                            FindControl(Of DateTimePicker)(frmEvent, "dtpBellStartTime").Value = dtStart
-                                            FindControl(Of NumericUpDown)(frmEvent, "nudBellNum").Value = 3
-                                            FindControl(Of NumericUpDown)(frmEvent, "nudIntervalMin").Value = 10
-                                        ElseIf intStep = 2 Then
-                                            ClickButton(frmEvent, "btnOK")
-                                        End If
-                                    End Sub
+            objRoot.DialogSteps(Sub(frmEvent)
+                                    frmEvent.Controls.Find("txtboxTitle", True)(0).Text = "Exam"
+                                    FindControl(Of DateTimePicker)(frmEvent, "dtpBellStartTime").Value = dtStart
+                                    FindControl(Of NumericUpDown)(frmEvent, "nudBellNum").Value = 3
+                                    FindControl(Of NumericUpDown)(frmEvent, "nudIntervalMin").Value = 10
+                                End Sub,
+                                Sub(frmEvent) ClickButton(frmEvent, "btnOK"))
             Dim frmMain As Form = StartLicensed(objRoot)
 
             ClickCell(frmMain.Controls.Find("MyDataGridViewDay", True)(0), 0, 0)
@@ -474,24 +458,14 @@ Public Class MainFormTests
     Public Sub ATermSetForNextYearInTheSchoolSettingsIsSavedAndShownOnTheTermTab()
         Using objRoot As New TestRoot(True)
             Dim dtStart As New Date(Today.Year + 1, 2, 1)
-            Dim intStep As Integer = 0
-            objRoot.DialogHandler = Sub(frmSchool)
-                                        intStep += 1
-                                        Select Case intStep
-                                            Case 1
-                                                FindControl(Of RadioButton)(frmSchool, "rdbtnNextSchoolYear").PerformClick()
-                                            Case 2
-                                                FindControl(Of ComboBox)(frmSchool, "cmboxTermNumberList").SelectedIndex = 1
-                                                FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermStartDate").Value = dtStart
-                                                FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermEndDate").Value = dtStart.AddDays(60)
-                                            Case 3
-                                                ClickButton(frmSchool, "btnSetOneTerm")
-                                            Case 4
-                                                ClickButton(frmSchool, "btnSaveTerms")
-                                            Case Else
-                                                frmSchool.DialogResult = DialogResult.Cancel
-                                        End Select
-                                    End Sub
+            objRoot.DialogSteps(Sub(frmSchool) FindControl(Of RadioButton)(frmSchool, "rdbtnNextSchoolYear").PerformClick(),
+                                Sub(frmSchool)
+                                    FindControl(Of ComboBox)(frmSchool, "cmboxTermNumberList").SelectedIndex = 1
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermStartDate").Value = dtStart
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermEndDate").Value = dtStart.AddDays(60)
+                                End Sub,
+                                Sub(frmSchool) ClickButton(frmSchool, "btnSetOneTerm"),
+                                Sub(frmSchool) ClickButton(frmSchool, "btnSaveTerms"))
             Dim frmMain As Form = StartLicensed(objRoot)
 
             ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
@@ -510,22 +484,13 @@ Public Class MainFormTests
     Public Sub AHolidaySetForNextYearInTheSchoolSettingsIsSaved()
         Using objRoot As New TestRoot(True)
             Dim dtHoliday As New Date(Today.Year + 1, 3, 1)
-            Dim intStep As Integer = 0
-            objRoot.DialogHandler = Sub(frmSchool)
-                                        intStep += 1
-                                        Select Case intStep
-                                            Case 1
-                                                FindControl(Of RadioButton)(frmSchool, "rdbtnHolidayNextYear").PerformClick()
-                                            Case 2
-                                                frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Show Day"
-                                                FindControl(Of DateTimePicker)(frmSchool, "dtpckrHolidayDate").Value = dtHoliday
-                                                ClickButton(frmSchool, "btnSetOneHoliday")
-                                            Case 3
-                                                ClickButton(frmSchool, "btnSaveHolidays")
-                                            Case Else
-                                                frmSchool.DialogResult = DialogResult.Cancel
-                                        End Select
-                                    End Sub
+            objRoot.DialogSteps(Sub(frmSchool) FindControl(Of RadioButton)(frmSchool, "rdbtnHolidayNextYear").PerformClick(),
+                                Sub(frmSchool)
+                                    frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Show Day"
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtpckrHolidayDate").Value = dtHoliday
+                                    ClickButton(frmSchool, "btnSetOneHoliday")
+                                End Sub,
+                                Sub(frmSchool) ClickButton(frmSchool, "btnSaveHolidays"))
             Dim frmMain As Form = StartLicensed(objRoot)
 
             ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
@@ -588,26 +553,15 @@ Public Class MainFormTests
     <Fact>
     Public Sub TheAdministratorCreatesAUserAccountInTheSystemSettings()
         Using objRoot As New TestRoot(True)
-            Dim intStep As Integer = 0
-            objRoot.DialogHandler = Sub(frmDialog)
-                                        If frmDialog.Name = "fclsUserAccount" Then
-                                            frmDialog.Controls.Find("txtboxUsername", True)(0).Text = "office"
-                                            FindControl(Of RadioButton)(frmDialog, "rdbtnAlarmUser").Checked = True
-                                            frmDialog.Controls.Find("txtboxPassword", True)(0).Text = "bell1"
-                                            frmDialog.Controls.Find("txtboxRetypedPassword", True)(0).Text = "bell1"
-                                            ClickButton(frmDialog, "btnSave")
-                                            Return
-                                        End If
-                                        intStep += 1
-                                        Select Case intStep
-                                            Case 1
-                                                LogInAsAdministrator(frmDialog)
-                                            Case 2
-                                                ClickButton(frmDialog, "btnCreateAccount")
-                                            Case Else
-                                                frmDialog.DialogResult = DialogResult.Cancel
-                                        End Select
-                                    End Sub
+            objRoot.DialogSteps(AddressOf LogInAsAdministrator,
+                                Sub(frmSettings) ClickButton(frmSettings, "btnCreateAccount"),
+                                Sub(frmAccount)
+                                    frmAccount.Controls.Find("txtboxUsername", True)(0).Text = "office"
+                                    FindControl(Of RadioButton)(frmAccount, "rdbtnAlarmUser").Checked = True
+                                    frmAccount.Controls.Find("txtboxPassword", True)(0).Text = "bell1"
+                                    frmAccount.Controls.Find("txtboxRetypedPassword", True)(0).Text = "bell1"
+                                    ClickButton(frmAccount, "btnSave")
+                                End Sub)
             Dim frmMain As Form = StartLicensed(objRoot)
 
             ClickOnTab(frmMain, "tbSettings", "btnManageSystemSettings")

@@ -70,6 +70,22 @@ Friend Class TestRoot
     End Property
 
     ''' <summary>
+    ''' Modal dialogs are handled by these steps in turn, one on each tick; once they are all done,
+    ''' the next dialog is cancelled.
+    ''' </summary>
+    Public Sub DialogSteps(ByVal ParamArray aSteps() As Action(Of Form))
+        Dim intStep As Integer = 0
+        objDialogHandler = Sub(frmDialog)
+                               intStep += 1
+                               If intStep <= aSteps.Length Then
+                                   aSteps(intStep - 1)(frmDialog)
+                               Else
+                                   frmDialog.DialogResult = DialogResult.Cancel
+                               End If
+                           End Sub
+    End Sub
+
+    ''' <summary>
     ''' A data source on this root with its DataSet loaded.
     ''' </summary>
     Public Function OpenData() As clsDataSource
