@@ -107,20 +107,55 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' Raises an event of a control through its protected On method, as the user's action does.
+    ''' </summary>
+    Private Sub RaiseControlEvent(ByVal ctlTarget As Control, ByVal strOnMethod As String, ByVal objArgs As EventArgs)
+        ctlTarget.GetType().GetMethod(strOnMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(ctlTarget, New Object() {objArgs})
+    End Sub
+
+    ''' <summary>
     ''' Makes a cell of a grid current and raises its cell click, as a mouse click on it does.
     ''' </summary>
     Private Sub ClickCell(ByVal grdGrid As DataGridView, ByVal intColumn As Integer, ByVal intRow As Integer)
         grdGrid.CurrentCell = grdGrid(intColumn, intRow)
-        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(grdGrid, New Object() {New DataGridViewCellEventArgs(intColumn, intRow)})
+        RaiseControlEvent(grdGrid, "OnCellClick", New DataGridViewCellEventArgs(intColumn, intRow))
     End Sub
 
     ''' <summary>
     ''' Releases the right mouse button over a grid's top-left corner.
     ''' </summary>
     Private Sub RightClickCorner(ByVal grdGrid As DataGridView)
-        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(grdGrid, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0)})
+        RaiseControlEvent(grdGrid, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Creates a template of the given type on the Template tab: the name typed, then Enter.
+    ''' </summary>
+    Private Sub CreateTemplate(ByVal frmMain As Form, ByVal strType As String, ByVal strName As String)
+        FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+        FindControl(Of RadioButton)(frmMain, strType).Checked = True
+        Dim cmbName As ComboBox = FindControl(Of ComboBox)(frmMain, "cmboxTemplateName")
+        cmbName.Text = strName
+        RaiseControlEvent(cmbName, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Enter)))
+    End Sub
+
+    ''' <summary>
+    ''' Shows the template days on the Template tab, read afresh, and selects the first.
+    ''' </summary>
+    Private Sub SelectFirstTemplateDay(ByVal frmMain As Form)
+        FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+        FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
+        FindControl(Of RadioButton)(frmMain, "rdbtnDay").Checked = True
+        ClickCell(FindControl(Of DataGridView)(frmMain, "MyTemplateDayAndTermDataGridView"), 0, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Records term 1 of a year, 30 days from its first day, as the school settings do.
+    ''' </summary>
+    Private Sub SaveTerm1(ByVal dtStart As Date)
+        Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
+        Assert.True(New clsDataSource().SaveTerms(ltTerms, "1_"))
     End Sub
 
     ''' <summary>
@@ -189,15 +224,14 @@ Public Class MainFormTests
             Dim frmMain As Form = StartLicensed(objRoot)
             Dim objData As New clsDataSource
             Dim dtStart As New Date(Today.Year + 1, 2, 1)
-            Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
-            Assert.True(objData.SaveTerms(ltTerms, "1_"))
+            SaveTerm1(dtStart)
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
 
             FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tpYear", True)(0)
             FindControl(Of RadioButton)(frmMain, "rdbtnNextYear").PerformClick()
             Dim lstTemplates As ListBox = frmMain.Controls.Find("lstboxYearTemplateList", True)(0)
             lstTemplates.SelectedItem = "Normal"
-            GetType(ListBox).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lstTemplates, New Object() {EventArgs.Empty})
+            RaiseControlEvent(lstTemplates, "OnClick", EventArgs.Empty)
             ClickButton(frmMain, "btnApplyYearTemplate")
             Dim dtWait As Date = Now.AddSeconds(10)
             Do While ControlText(frmMain, "lblApplyTemplateMessage") = "Applying..." And Now < dtWait
@@ -247,12 +281,7 @@ Public Class MainFormTests
             Dim intDayID As Integer = objData.GetTemplateDataList(1)(0).ID
             objRoot.Answer = DialogResult.Yes
 
-            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
-            Dim cmbName As ComboBox = frmMain.Controls.Find("cmboxTemplateName", True)(0)
-            cmbName.Text = "Week A"
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(cmbName, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            CreateTemplate(frmMain, "rdbtnWeek", "Week A")
             ClickCell(frmMain.Controls.Find("MyTemplateWeekDataGridView", True)(0), 0, 0)
             FindControl(Of ComboBox)(frmMain, "cmboxDayListOnWeekGrid").SelectedItem = "Normal"
             ClickButton(frmMain, "btnTemplateSave")
@@ -293,8 +322,7 @@ Public Class MainFormTests
             Dim objData As New clsDataSource
             Dim frmMain As Form = StartLicensed(objRoot)
             Dim dtStart As New Date(Today.Year + 1, 2, 1)
-            Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1)}
-            Assert.True(objData.SaveTerms(ltTerms, "1_"))
+            SaveTerm1(dtStart)
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.DialogHandler = Sub(frmApply)
                                         FindControl(Of RadioButton)(frmApply, "rdbtnDay").PerformClick()
@@ -331,20 +359,14 @@ Public Class MainFormTests
             Dim intWeekID As Integer = objData.GetTemplateDataList(2)(0).ID
             objRoot.Answer = DialogResult.Yes
 
-            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            FindControl(Of RadioButton)(frmMain, "rdbtnTerm").Checked = True
-            Dim cmbName As ComboBox = frmMain.Controls.Find("cmboxTemplateName", True)(0)
-            cmbName.Text = "Term A"
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(cmbName, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            CreateTemplate(frmMain, "rdbtnTerm", "Term A")
             ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
             FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
             ' A week inserted before the first from its row header's menu is saved blank.
             objRoot.DialogHandler = Sub(frmInsert) ClickButton(frmInsert, "btnInsertRow")
             Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
             Dim rctHeader As Drawing.Rectangle = grdTerm.GetCellDisplayRectangle(-1, 0, False)
-            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(grdTerm, New Object() {New MouseEventArgs(MouseButtons.Right, 1, rctHeader.X + 5, rctHeader.Y + 5, 0)})
+            RaiseControlEvent(grdTerm, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, rctHeader.X + 5, rctHeader.Y + 5, 0))
             ClickButton(frmMain, "btnTemplateSave")
 
             Assert.Equal("-1_" & intWeekID & "_", objData.GetTemplateDataList(3).Find(Function(t) t.Name = "Term A").Settings)
@@ -366,10 +388,7 @@ Public Class MainFormTests
                                         ClickButton(frmRename, "btnSave")
                                     End Sub
 
-            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
-            FindControl(Of RadioButton)(frmMain, "rdbtnDay").Checked = True
-            ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
+            SelectFirstTemplateDay(frmMain)
             ClickButton(frmMain, "btnTemplateRenameAs")
 
             Assert.Contains("Rename As Regular - done.", objRoot.Messages)
@@ -389,10 +408,7 @@ Public Class MainFormTests
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.Answer = DialogResult.Yes
 
-            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
-            FindControl(Of RadioButton)(frmMain, "rdbtnWeek").Checked = True
-            FindControl(Of RadioButton)(frmMain, "rdbtnDay").Checked = True
-            ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
+            SelectFirstTemplateDay(frmMain)
             ClickButton(frmMain, "btnTemplateDelete")
 
             Assert.Empty(objData.GetTemplateDataList(1))
