@@ -86,34 +86,6 @@ Partial Public Class norbeRen
     End Sub
 
     ''' <summary>
-    ''' Mono's grids raise no cell click or cell mouse-up for a row header or the top-left corner,
-    ''' as Windows does, so there a release over a header is handed to the same handlers.
-    ''' </summary>
-    Private Sub GridHeader_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) _
-        Handles MyDataGridViewDay.MouseUp, MyDataGridViewSemester.MouseUp, MyTemplateDayAndTermDataGridView.MouseUp
-        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
-        Try
-            Dim grdGrid As DataGridView = DirectCast(sender, DataGridView)
-            Dim objHit As DataGridView.HitTestInfo = grdGrid.HitTest(e.X, e.Y)
-            If objHit.Type <> DataGridViewHitTestType.RowHeader And objHit.Type <> DataGridViewHitTestType.TopLeftHeader Then Exit Sub
-
-            Dim objCellMouse As New DataGridViewCellMouseEventArgs(-1, objHit.RowIndex, e.X, e.Y, e)
-            If grdGrid Is MyDataGridViewDay Then
-                If e.Button = MouseButtons.Left Then
-                    MyDataGridViewDay_CellClick(grdGrid, New DataGridViewCellEventArgs(-1, objHit.RowIndex))
-                End If
-                MyDataGridViewDay_CellMouseUp(grdGrid, objCellMouse)
-            ElseIf grdGrid Is MyDataGridViewSemester Then
-                MyDataGridViewSemester_CellMouseUp(grdGrid, objCellMouse)
-            Else
-                MyTemplateDayAndTermDataGridView_CellMouseUp(grdGrid, objCellMouse)
-            End If
-        Catch ex As Exception
-            objMessage.DisplayAndLog("GridHeader_MouseUp() Exception: " & ex.Message)
-        End Try
-    End Sub
-
-    ''' <summary>
     ''' Brings the calendar back to this year with today's month shown.
     ''' </summary>
     Private Sub DisplayThisMonth()

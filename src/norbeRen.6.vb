@@ -617,8 +617,6 @@ LABEL_PROCESS_COMPLETE:
                         MyDataGridViewDay(0, MyDataGridViewDay.RowCount - 1).Selected = True
                     End If
                 End If
-
-                ltBellStartTime = ltBellStartTimeBackup
             End If
         ElseIf objDayBell.IsChanged Then
             If objDayBell.IsBackedUp Then
@@ -740,6 +738,7 @@ LABEL_PROCESS_COMPLETE:
                 btnDaySave.Enabled = False
             Else
                 btnDaySave.Enabled = True
+                objDayBell.IsUpdated = True
 
                 objDayBell.DayData.TemplateApplied = False
                 ' An empty timetable leaves only the blank row, and it is marked -1. A timetable

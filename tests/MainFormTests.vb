@@ -130,6 +130,15 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' Clicks a row's header: the row selected, as the press does, then the button released over it.
+    ''' </summary>
+    Private Sub ClickRowHeader(ByVal grdGrid As DataGridView, ByVal intRow As Integer, Optional ByVal intButton As MouseButtons = MouseButtons.Left)
+        grdGrid.Rows(intRow).Selected = True
+        Dim rctHeader As Drawing.Rectangle = grdGrid.GetCellDisplayRectangle(-1, intRow, False)
+        RaiseControlEvent(grdGrid, "OnMouseUp", New MouseEventArgs(intButton, 1, rctHeader.X + 5, rctHeader.Y + 5, 0))
+    End Sub
+
+    ''' <summary>
     ''' Creates a template of the given type on the Template tab: the name typed, then Enter.
     ''' </summary>
     Private Sub CreateTemplate(ByVal frmMain As Form, ByVal strType As String, ByVal strName As String)
@@ -182,6 +191,73 @@ Public Class MainFormTests
             Dim objKey As New DayBellData
             objKey.BellDate = Today
             Assert.Equal("Assembly@" & Today.AddHours(23).ToString("h:mm tt") & "^6|", New clsDataSource().GetDayBellData(objKey).BellSettings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The main form started on today's timetable of three saved bells.
+    ''' </summary>
+    Private Function StartOnThreeBells(ByVal objRoot As TestRoot) As Form
+        Dim objDay As New SpecificDayData
+        objDay.YearNo = Today.Year
+        objDay.DayNo1 = Today.DayOfYear
+        objDay.BellPointer = 0
+        objDay.BellSettings = "School Start@8:30 a.m.^5|Period 1@9:05 a.m.^5|Lunch@12:30 p.m.^5|"
+        Assert.True(objRoot.OpenData().UpdateSpecificDay(objDay))
+        Return StartLicensed(objRoot)
+    End Function
+
+    Private Function TodaysBells() As String
+        Dim objKey As New DayBellData
+        objKey.BellDate = Today
+        Return New clsDataSource().GetDayBellData(objKey).BellSettings
+    End Function
+
+    <Fact>
+    Public Sub ABellDeletedFromItsRowHeaderIsSavedAndAnUnsavedDeletionIsAskedAbout()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartOnThreeBells(objRoot)
+            Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
+            objRoot.Answer = DialogResult.Yes
+
+            ClickRowHeader(grdDay, 1)
+            ClickButton(frmMain, "btnDayDelete")
+            ClickButton(frmMain, "btnDaySave")
+
+            Assert.Equal("Are you sure you want to delete the bell settings in row 2?", objRoot.Messages(0))
+            Assert.Contains("The bell timetable on " & Today.ToString("d") & " is saved in database.", objRoot.Messages)
+            Assert.Equal("School Start@8:30 a.m.^5|Lunch@12:30 p.m.^5|", TodaysBells())
+
+            ClickRowHeader(grdDay, 0)
+            ClickButton(frmMain, "btnDayDelete")
+            ClickButton(frmMain, If(Today.DayOfYear > 1, "btnDayLeftArrow", "btnDayRightArrow"))
+            Assert.Contains("Would you like to save data on " & Today.ToString("d") & "?", objRoot.Messages)
+            Assert.Equal("Lunch@12:30 p.m.^5|", TodaysBells())
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowsRestoredByUndoAreSavedWithTheNextBell()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartOnThreeBells(objRoot)
+            Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
+            objRoot.Answer = DialogResult.Yes
+
+            grdDay.Rows(0).Selected = True
+            ClickRowHeader(grdDay, 1)
+            ClickButton(frmMain, "btnDayDelete")
+            ClickButton(frmMain, "btnDayUndo")
+            ClickCell(grdDay, 0, 3)
+            frmMain.Controls.Find("cmboxBellTitle", True)(0).Text = "Extra Bell"
+            ClickCell(grdDay, 1, 3)
+            FindControl(Of DateTimePicker)(frmMain, "dtpBellStartTime").Value = Today.AddHours(11).AddMinutes(55)
+            ClickCell(grdDay, 2, 3)
+            ClickCell(grdDay, 3, 3)
+            ClickButton(frmMain, "btnDaySave")
+
+            Assert.Equal("School Start@8:30 a.m.^5|Period 1@9:05 a.m.^5|Extra Bell@11:55 a.m.^5|Lunch@12:30 p.m.^5|", TodaysBells())
             frmMain.Close()
         End Using
     End Sub
@@ -364,9 +440,7 @@ Public Class MainFormTests
             FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
             ' A week inserted before the first from its row header's menu is saved blank.
             objRoot.DialogHandler = Sub(frmInsert) ClickButton(frmInsert, "btnInsertRow")
-            Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
-            Dim rctHeader As Drawing.Rectangle = grdTerm.GetCellDisplayRectangle(-1, 0, False)
-            RaiseControlEvent(grdTerm, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, rctHeader.X + 5, rctHeader.Y + 5, 0))
+            ClickRowHeader(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, MouseButtons.Right)
             ClickButton(frmMain, "btnTemplateSave")
 
             Assert.Equal("-1_" & intWeekID & "_", objData.GetTemplateDataList(3).Find(Function(t) t.Name = "Term A").Settings)
@@ -492,6 +566,29 @@ Public Class MainFormTests
             Assert.Contains("Term settings are saved.", objRoot.Messages)
             ClickOnTab(frmMain, "tbSemester", "btnThisOrNextYear")
             Assert.Equal("Term 1 in " & dtStart.Year, ControlText(frmMain, "txtboxTerm"))
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ATermDeletedFromItsRowHeaderInTheSchoolSettingsIsSaved()
+        Using objRoot As New TestRoot(True)
+            Dim dtStart As New Date(Today.Year, 2, 1)
+            objRoot.Answer = DialogResult.Yes
+            objRoot.DialogSteps(Sub(frmSchool)
+                                    ClickRowHeader(FindControl(Of DataGridView)(frmSchool, "dgvTermGridData"), 1)
+                                    ClickButton(frmSchool, "btnDeleteTerm")
+                                    ClickButton(frmSchool, "btnSaveTerms")
+                                End Sub)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim ltTerms As New List(Of TermInfo) From {New TermInfo(dtStart.Year, 1, dtStart, dtStart.AddDays(30), 1, -1),
+                                                       New TermInfo(dtStart.Year, 2, dtStart.AddDays(60), dtStart.AddDays(90), 1, -1)}
+            Assert.True(New clsDataSource().SaveTerms(ltTerms, "1_2_"))
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Assert.Contains("Are you sure you want to delete the Term 2 ?", objRoot.Messages)
+            Assert.Equal(1, New clsDataSource().GetTermInfoList(dtStart.Year).Count)
             frmMain.Close()
         End Using
     End Sub

@@ -12,6 +12,44 @@ Friend Class MyDataGridView
     Public Sub New()
     End Sub
 
+    ''' <summary>
+    ''' Mono raises no cell mouse-up or cell click for a row header or the top-left corner, and does
+    ''' not make a clicked row current, as Windows does; there the grid gives them itself. Mono's own
+    ''' OnCell methods need a real cell, so the handlers are called from the grid's event list.
+    ''' </summary>
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        Dim objHit As HitTestInfo = HitTest(e.X, e.Y)
+        Dim blnHeader As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing AndAlso _
+            (objHit.Type = DataGridViewHitTestType.RowHeader Or objHit.Type = DataGridViewHitTestType.TopLeftHeader)
+        If blnHeader Then
+            If objHit.RowIndex >= 0 Then SetCurrentCellAddressCore(0, objHit.RowIndex, False, False, True)
+            CType(Events(GridEventKey("CellMouseUpEvent")), DataGridViewCellMouseEventHandler)?.Invoke(Me, New DataGridViewCellMouseEventArgs(-1, objHit.RowIndex, e.X, e.Y, e))
+        End If
+        MyBase.OnMouseUp(e)
+        If blnHeader And e.Button = MouseButtons.Left Then
+            CType(Events(GridEventKey("CellClickEvent")), DataGridViewCellEventHandler)?.Invoke(Me, New DataGridViewCellEventArgs(-1, objHit.RowIndex))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono keeps a list's old position when the grid is bound to that list again after rows were
+    ''' removed, and throws where that position no longer exists; there a new binding context
+    ''' starts the list afresh.
+    ''' </summary>
+    Public Shadows Property DataSource() As Object
+        Get
+            Return MyBase.DataSource
+        End Get
+        Set(ByVal value As Object)
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then BindingContext = New BindingContext
+            MyBase.DataSource = value
+        End Set
+    End Property
+
+    Private Function GridEventKey(ByVal strName As String) As Object
+        Return GetType(DataGridView).GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+    End Function
+
     Protected Overrides Sub OnRowPostPaint(ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs)
         MyBase.OnRowPostPaint(e)
 
