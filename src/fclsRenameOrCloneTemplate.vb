@@ -134,8 +134,8 @@ Public Class fclsRenameOrCloneTemplate
             ' The cached table is refreshed after the write so later name lookups see the change.
             objData.RefreshDataSetTable(strTable)
         Else
-            ' A rename onto an existing name closes with OK without writing anything.
-            If blnIsRename = True Then
+            ' A rename onto the template's own name closes with OK without writing anything.
+            If blnIsRename = True And strOldName = strNewName Then
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             Else

@@ -263,9 +263,7 @@ Partial Public Class norbeRen
         End If
 
         For Each t As TemplateData In lst
-            ' Matching is by substring and the first hit wins, so list order decides between names
-            ' that overlap.
-            If t.Name.Contains(strName) Then
+            If t.Name.Equals(strName) Then
                 blnNameExists = True
                 intID = t.ID
 
@@ -501,6 +499,8 @@ LABEL_PROCESS_COMPLETE:
                     booSaved = True
 
                     SetupTemplateDataList(1)
+                    ' A new template now has its row, which the next save updates.
+                    objTemplateData.ID = ltTemplateDataList.Find(Function(t) t.Name.Equals(objTemplateData.Name)).ID
                     RefreshTemplateDayGridView(ltTemplateNameList)
                     objTemplateDataState.IsChanged = False
 

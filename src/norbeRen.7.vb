@@ -332,6 +332,7 @@ Partial Public Class norbeRen
         End If
 
         ltTemplateTermWeeks = New List(Of TemplateTermGridData)
+        ltDeletedWeeks = New List(Of IndexObjectBackup)
 
         blnPerTermWeekDataExit = False
 
@@ -568,9 +569,11 @@ Partial Public Class norbeRen
                 btnTemplateSave.Enabled = True
 
             ElseIf result = DialogResult.Ignore Then
-                ' delete this row
+                ' delete this row, kept with its index for Cancel
+                ltDeletedWeeks.Add(New IndexObjectBackup(e.RowIndex, ltTemplateTermWeeks(e.RowIndex), ""))
                 ltTemplateTermWeeks.Remove(ltTemplateTermWeeks(e.RowIndex))
                 objTemplateDataState.IsChanged = True
+                btnTemplateChangeCancel.Enabled = True
 
                 RefreshTemplateTermGridView()
 
@@ -831,6 +834,7 @@ Partial Public Class norbeRen
             Else
 
                 ltTemplateTermWeeks = New List(Of TemplateTermGridData)
+                ltDeletedWeeks = New List(Of IndexObjectBackup)
 
                 RefreshTemplateTermGridView()
 

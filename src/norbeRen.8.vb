@@ -395,6 +395,7 @@ Partial Public Class norbeRen
                             ltTemplateTermWeeks.Insert(intWeekIndex, ltDeletedWeeks.Item(ltDeletedWeeks.Count - 1 - i).Data)   'get the copy of backup data from the list in reverse order 
                         End If                                          'insert back to the datagridview original position from the backup list
                     Next
+                    ltDeletedWeeks.Clear()
                     Call RefreshTemplateTermGridView()
                     objTemplateDataState.ChangedType = 4
                 End If
@@ -486,7 +487,7 @@ Partial Public Class norbeRen
                     For i = 0 To ltTemplateTermWeeks.Count - 2
                         blnDayExists = False
                         strSelectedTemplateWeekName = MyTemplateDayAndTermDataGridView.Rows(i).Cells(0).Value.ToString  'get week name selected for each week
-                        If String.IsNullOrEmpty(strSelectedTemplateWeekName) Then
+                        If String.IsNullOrEmpty(strSelectedTemplateWeekName) Or strSelectedTemplateWeekName = gcstrSelectTemplateWeekName Then
                             'Inform the user if he/she really wants a blank week? if yes, continue
                             If MessageBox.Show("Row " & i + 1 & " is empty. Are you sure you want to leave the whole week blank?", "Confirm No School Bell Day", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                 strTemplateSettings = strTemplateSettings & "-1" & "_"     'add -1 for a blank week
@@ -529,6 +530,7 @@ Partial Public Class norbeRen
                 End If
             End If
             objTemplateDataState.IsChanged = False
+            ltDeletedWeeks = New List(Of IndexObjectBackup)
             Call HideDayListOnWeekGrid()
             btnTemplateChangeCancel.Enabled = False
             btnTemplateSave.Enabled = False

@@ -192,7 +192,7 @@ Partial Public Class norbeRen
     ''' <summary>
     ''' Deleted weeks are gathered in this list together with the name held just above.
     ''' </summary>
-    Private ltDeletedWeeks As List(Of IndexObjectBackup)
+    Private ltDeletedWeeks As New List(Of IndexObjectBackup)
 
     Private strSemesterSelected As String
     Private blnTemplateNameClicked As Boolean

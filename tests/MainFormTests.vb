@@ -40,11 +40,11 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Saves the template day "Normal" with the given bells.
+    ''' Saves the template day "Normal", or another name given, with the given bells.
     ''' </summary>
-    Private Sub SaveTemplateDayNormal(ByVal strBells As String)
+    Private Sub SaveTemplateDayNormal(ByVal strBells As String, Optional ByVal strName As String = "Normal")
         Dim objTemplate As New TemplateData
-        objTemplate.Name = "Normal"
+        objTemplate.Name = strName
         objTemplate.Settings = strBells
         Assert.True(New clsDataSource().SaveTemplate(objTemplate))
     End Sub
@@ -249,12 +249,7 @@ Public Class MainFormTests
             ClickRowHeader(grdDay, 1)
             ClickButton(frmMain, "btnDayDelete")
             ClickButton(frmMain, "btnDayUndo")
-            ClickCell(grdDay, 0, 3)
-            frmMain.Controls.Find("cmboxBellTitle", True)(0).Text = "Extra Bell"
-            ClickCell(grdDay, 1, 3)
-            FindControl(Of DateTimePicker)(frmMain, "dtpBellStartTime").Value = Today.AddHours(11).AddMinutes(55)
-            ClickCell(grdDay, 2, 3)
-            ClickCell(grdDay, 3, 3)
+            AddBell(frmMain, 3, "Extra Bell", Today.AddHours(11).AddMinutes(55))
             ClickButton(frmMain, "btnDaySave")
 
             Assert.Equal("School Start@8:30 a.m.^5|Period 1@9:05 a.m.^5|Extra Bell@11:55 a.m.^5|Lunch@12:30 p.m.^5|", TodaysBells())
@@ -438,12 +433,54 @@ Public Class MainFormTests
             CreateTemplate(frmMain, "rdbtnTerm", "Term A")
             ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
             FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
-            ' A week inserted before the first from its row header's menu is saved blank.
-            objRoot.DialogHandler = Sub(frmInsert) ClickButton(frmInsert, "btnInsertRow")
-            ClickRowHeader(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, MouseButtons.Right)
+            Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
+            ' A week removed from its row header's menu comes back on Cancel.
+            objRoot.DialogSteps(Sub(frmRemove) ClickButton(frmRemove, "btnRemoveRow"),
+                                Sub(frmInsert) ClickButton(frmInsert, "btnInsertRow"))
+            ClickRowHeader(grdTerm, 0, MouseButtons.Right)
+            ClickButton(frmMain, "btnTemplateChangeCancel")
+            Assert.Equal("Week A", grdTerm(0, 0).Value)
+            ' A week inserted before the first and left unfilled is saved blank after the question.
+            ClickRowHeader(grdTerm, 0, MouseButtons.Right)
             ClickButton(frmMain, "btnTemplateSave")
 
+            Assert.Equal(New List(Of String) From {"Row 1 is empty. Are you sure you want to leave the whole week blank?", "Template Settings has been saved in database."}, objRoot.Messages)
             Assert.Equal("-1_" & intWeekID & "_", objData.GetTemplateDataList(3).Find(Function(t) t.Name = "Term A").Settings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Adds a bell on the given row of the day panel: its title, start time, then OK.
+    ''' </summary>
+    Private Sub AddBell(ByVal frmMain As Form, ByVal intRow As Integer, ByVal strTitle As String, ByVal dtStart As Date)
+        Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
+        ClickCell(grdDay, 0, intRow)
+        frmMain.Controls.Find("cmboxBellTitle", True)(0).Text = strTitle
+        ClickCell(grdDay, 1, intRow)
+        FindControl(Of DateTimePicker)(frmMain, "dtpBellStartTime").Value = dtStart
+        ClickCell(grdDay, 2, intRow)
+        ClickCell(grdDay, 3, intRow)
+    End Sub
+
+    <Fact>
+    Public Sub ANewTemplateDaySavedTwiceIsOneRowAndATemplateOpensByItsWholeName()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            CreateTemplate(frmMain, "rdbtnDay", "Normal Day")
+            AddBell(frmMain, 0, "Start", Today.AddHours(8.5))
+            ClickButton(frmMain, "btnDaySave")
+            AddBell(frmMain, 1, "Lunch", Today.AddHours(12.5))
+            ClickButton(frmMain, "btnDaySave")
+            Assert.Equal(New List(Of String) From {"Start@8:30 a.m.^5|Lunch@12:30 p.m.^5|"}, objData.GetTemplateDataList(1).ConvertAll(Function(t) t.Settings))
+
+            SaveTemplateDayNormal("Late@10:00 a.m.^5|")
+            SelectFirstTemplateDay(frmMain)
+            ClickCell(FindControl(Of DataGridView)(frmMain, "MyTemplateDayAndTermDataGridView"), 1, 0)
+            Assert.Equal("Normal", ControlText(frmMain, "txtboxDay"))
+            Assert.Equal("Late", FindControl(Of DataGridView)(frmMain, "MyDataGridViewDay")(0, 0).Value)
             frmMain.Close()
         End Using
     End Sub
@@ -457,7 +494,11 @@ Public Class MainFormTests
             Dim objData As New clsDataSource
             Dim frmMain As Form = StartLicensed(objRoot)
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
+            SaveTemplateDayNormal("Start@9:30 a.m.^5|", "Other")
             objRoot.DialogHandler = Sub(frmRename)
+                                        ' A name taken by another template is refused, and the dialog stays open.
+                                        frmRename.Controls.Find("txtboxName", True)(0).Text = "Other"
+                                        ClickButton(frmRename, "btnSave")
                                         frmRename.Controls.Find("txtboxName", True)(0).Text = "Regular"
                                         ClickButton(frmRename, "btnSave")
                                     End Sub
@@ -465,6 +506,7 @@ Public Class MainFormTests
             SelectFirstTemplateDay(frmMain)
             ClickButton(frmMain, "btnTemplateRenameAs")
 
+            Assert.Equal("The name already exists. Please use a different name.", objRoot.Messages(0))
             Assert.Contains("Rename As Regular - done.", objRoot.Messages)
             Assert.Equal("Start@8:30 a.m.^5|", objData.GetTemplateDataList(1).Find(Function(t) t.Name = "Regular").Settings)
             frmMain.Close()
