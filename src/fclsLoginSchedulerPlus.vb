@@ -125,7 +125,7 @@ Public Class fclsLoginSchedulerPlus
 
         strLoginName = strLoginName.ToLower()
 
-        strPassword = txtboxPassword.Text.Trim()
+        strPassword = txtboxPassword.Text.Trim().ToLower()
         blnIsValid = False
         Try
             For Each eachUser In ltUserList

@@ -1402,10 +1402,10 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       Dim intIndexNo As Integer
       For intIndexNo = 0 To ltDeletedHolidayGridData.Count - 1
         ' Restored holidays are placed by date order, not at their former index.
-        dtInsertDate = ltDeletedHolidayGridData(intIndexNo).Day
+        dtInsertDate = ltDeletedHolidayGridData(intIndexNo).GetDate
         Dim intCurrentIndex As Integer
         For intCurrentIndex = 0 To ltHolidayGridData.Count - 1
-          dtCurrentDate = ltHolidayGridData(intCurrentIndex).Day
+          dtCurrentDate = ltHolidayGridData(intCurrentIndex).GetDate
           If dtInsertDate < dtCurrentDate Then
             ' ToString("d") followed by CDate strips any time part before the holiday goes back
             ' into the grid list.

@@ -394,7 +394,7 @@ Public Class fclsSetupSystem
             intUserClickCnt += 1
         End If
 
-        strPassword = txtboxPassword.Text.Trim
+        strPassword = txtboxPassword.Text.Trim.ToLower
         blnUserIsExist = False
         blnPasswordIsCorrect = False
 
@@ -914,6 +914,7 @@ Public Class fclsSetupSystem
             Else
                 cmboxComPortList.Enabled = True
                 cmboxComPortList.Text = strPortName
+                FollowComboText(cmboxComPortList)
             End If
         Else
             cmboxComPortList.Enabled = False

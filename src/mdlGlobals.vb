@@ -696,6 +696,17 @@ Public Module mdl_Globals
 
 #Region " Common Functions "
 
+    ''' <summary>
+    ''' Windows clears a combo box's selection when its text is set to one not in its list; Mono
+    ''' keeps it, and a pick of that item then raises no SelectedIndexChanged. Under Mono the
+    ''' selection is put on the item matching the text, or on none, without raising the event.
+    ''' </summary>
+    Public Sub FollowComboText(ByVal cmbBox As System.Windows.Forms.ComboBox)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        GetType(System.Windows.Forms.ComboBox).GetField("selected_index", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .SetValue(cmbBox, cmbBox.FindStringExact(cmbBox.Text))
+    End Sub
+
 #End Region
 
 #End Region

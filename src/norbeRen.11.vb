@@ -196,9 +196,11 @@ Partial Public Class norbeRen
         dtpDrillDate.Enabled = False
 
         cmboxAlarmNameForDrill.Text = ""
+        FollowComboText(cmboxAlarmNameForDrill)
         cmboxAlarmNameForDrill.Enabled = False
 
         cmboxAllClearNameForDrill.Text = ""
+        FollowComboText(cmboxAllClearNameForDrill)
         cmboxAllClearNameForDrill.Enabled = False
 
         dtpDrillStart.Text = ""
@@ -880,7 +882,9 @@ Partial Public Class norbeRen
 
                     lstboxDayDrills.Items.Remove(lstboxDayDrills.SelectedItem)
 
-                    'Remove day drill setting pairs from 'DrillSettings' column in AlarmDrills table
+                    'Remove day drill setting pairs from 'DrillSettings' column in AlarmDrills table,
+                    'in the day's row as the table holds it now
+                    rwDrillDataRow = objData.GetDrillRowByDate(objDayDrillInfo.DrillDate, blnIsBellAlarmDrillMode)
                     rwDrillDataRow("Drill_Settings") = objDayDrillInfo.DayDrillsInString
 
                     ' When the last pair is deleted, the whole row for the date is deleted, and
@@ -908,7 +912,7 @@ Partial Public Class norbeRen
                     Else ' There is some drill settings left, update the drill datarow
                         ' Some pairs remain, so the row keeps its ID and only its settings string
                         ' is rewritten.
-                        objData.UpdateDayDrillSettings(dtpDrillDate.Value.Date, objDayDrillInfo.DayDrillsInString, objDayDrillInfo.ID, blnIsBellAlarmDrillMode)
+                        objData.UpdateDayDrillSettings(objDayDrillInfo.DrillDate, objDayDrillInfo.DayDrillsInString, objDayDrillInfo.ID, blnIsBellAlarmDrillMode)
 
                     End If
 

@@ -871,6 +871,7 @@ Partial Public Class norbeRen
 
             cmboxDayListOnWeekGrid.Location = location
             cmboxDayListOnWeekGrid.Text = strText
+            FollowComboText(cmboxDayListOnWeekGrid)
             cmboxDayListOnWeekGrid.Visible = True
 
         ElseIf e.ColumnIndex = 1 And e.RowIndex >= 0 Then
@@ -1002,6 +1003,7 @@ Partial Public Class norbeRen
 
                 cmboxWeekListOnTermGrid.Location = location
                 cmboxWeekListOnTermGrid.Text = MyTemplateDayAndTermDataGridView.CurrentCell.Value
+                FollowComboText(cmboxWeekListOnTermGrid)
                 cmboxWeekListOnTermGrid.Visible = True
 
             ElseIf e.ColumnIndex > 0 And e.RowIndex >= 0 Then

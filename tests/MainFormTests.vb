@@ -31,11 +31,12 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Logs in to the system settings dialog with the first password of a new install.
+    ''' Logs in to the system settings dialog with the first password of a new install, typed with
+    ''' capitals.
     ''' </summary>
     Private Sub LogInAsAdministrator(ByVal frmSettings As Form)
         frmSettings.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
-        frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
+        frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "ChangeMe"
         ClickButton(frmSettings, "btnLogin")
     End Sub
 
@@ -353,12 +354,15 @@ Public Class MainFormTests
             objRoot.Answer = DialogResult.Yes
 
             CreateTemplate(frmMain, "rdbtnWeek", "Week A")
-            ClickCell(frmMain.Controls.Find("MyTemplateWeekDataGridView", True)(0), 0, 0)
-            FindControl(Of ComboBox)(frmMain, "cmboxDayListOnWeekGrid").SelectedItem = "Normal"
+            ' Monday and Tuesday each set by picking the same day in turn.
+            For intDay As Integer = 0 To 1
+                ClickCell(frmMain.Controls.Find("MyTemplateWeekDataGridView", True)(0), 0, intDay)
+                FindControl(Of ComboBox)(frmMain, "cmboxDayListOnWeekGrid").SelectedItem = "Normal"
+            Next
             ClickButton(frmMain, "btnTemplateSave")
 
             Dim objWeek As TemplateData = objData.GetTemplateDataList(2).Find(Function(t) t.Name = "Week A")
-            Assert.Equal(intDayID & "_-1_-1_-1_-1_-1_-1_", objWeek.Settings)
+            Assert.Equal(intDayID & "_" & intDayID & "_-1_-1_-1_-1_-1_", objWeek.Settings)
             frmMain.Close()
         End Using
     End Sub
@@ -544,25 +548,44 @@ Public Class MainFormTests
             Assert.True(objData.SaveEmergencyAlarm("All Clear", "2+1|#0", True))
             Dim dtDay As New Date(Today.Year + 1, 3, 3)
 
-            ClickOnTab(frmMain, "tbDrills", "btnNewDrill")
-            FindControl(Of DateTimePicker)(frmMain, "dtpDrillDate").Value = dtDay
-            FindControl(Of DateTimePicker)(frmMain, "dtpDrillStart").Value = dtDay.AddHours(10)
-            FindControl(Of DateTimePicker)(frmMain, "dtpDrillEnd").Value = dtDay.AddHours(10.25)
-            FindControl(Of ComboBox)(frmMain, "cmboxAlarmNameForDrill").SelectedItem = "Fire"
-            FindControl(Of ComboBox)(frmMain, "cmboxAllClearNameForDrill").SelectedItem = "All Clear"
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbDrills", True)(0)
+            SaveDrill(frmMain, dtDay.AddHours(10), dtDay.AddHours(10.25))
+            SaveDrill(frmMain, dtDay.AddHours(13), dtDay.AddHours(13.25))
+            ' The first drill edited keeps its alarm names and takes its new end.
+            FindControl(Of ListBox)(frmMain, "lstboxDayDrills").SelectedIndex = 0
+            ClickButton(frmMain, "btnEditDrill")
+            FindControl(Of DateTimePicker)(frmMain, "dtpDrillEnd").Value = dtDay.AddHours(10.5)
             ClickButton(frmMain, "btnSaveDayDrill")
 
-            Assert.Equal(New List(Of String) From {"Saving done."}, objRoot.Messages)
-            Assert.NotNull(objData.GetDrillRowByDate(dtDay, True))
+            Assert.Equal(New List(Of String) From {"Saving done.", "Saving done.", "Saving done."}, objRoot.Messages)
+            Assert.Equal("|B^Fire@10:00 a.m.~All Clear@10:30 a.m.|B^Fire@1:00 p.m.~All Clear@1:15 p.m.|", objData.GetDrillRowByDate(dtDay, True)("Drill_Settings"))
 
-            ' Deleting the day's only drill removes the day's entry.
+            ' Deleting one drill keeps the other on its day; deleting the last removes the day's entry.
             objRoot.Answer = DialogResult.Yes
+            FindControl(Of ListBox)(frmMain, "lstboxDayDrills").SelectedIndex = 0
+            ClickButton(frmMain, "btnDeleteDrill")
+            objData.RefreshDataSetTable("AlarmDrills")
+            Assert.Equal("|B^Fire@1:00 p.m.~All Clear@1:15 p.m.|", objData.GetDrillRowByDate(dtDay, True)("Drill_Settings"))
+            Assert.Null(objData.GetDrillRowByDate(Today, True))
             FindControl(Of ListBox)(frmMain, "lstboxDayDrills").SelectedIndex = 0
             ClickButton(frmMain, "btnDeleteDrill")
             objData.RefreshDataSetTable("AlarmDrills")
             Assert.Null(objData.GetDrillRowByDate(dtDay, True))
             frmMain.Close()
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Saves a new drill of the Fire alarm and the All Clear on the Drills tab.
+    ''' </summary>
+    Private Sub SaveDrill(ByVal frmMain As Form, ByVal dtStart As Date, ByVal dtEnd As Date)
+        ClickButton(frmMain, "btnNewDrill")
+        FindControl(Of DateTimePicker)(frmMain, "dtpDrillDate").Value = dtStart.Date
+        FindControl(Of DateTimePicker)(frmMain, "dtpDrillStart").Value = dtStart
+        FindControl(Of DateTimePicker)(frmMain, "dtpDrillEnd").Value = dtEnd
+        FindControl(Of ComboBox)(frmMain, "cmboxAlarmNameForDrill").SelectedItem = "Fire"
+        FindControl(Of ComboBox)(frmMain, "cmboxAllClearNameForDrill").SelectedItem = "All Clear"
+        ClickButton(frmMain, "btnSaveDayDrill")
     End Sub
 
     <Fact>
@@ -658,6 +681,33 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub EveryYearHolidaysDeletedThenRestoredAreSavedAsEveryYear()
+        Using objRoot As New TestRoot(True)
+            objRoot.Answer = DialogResult.Yes
+            objRoot.DialogSteps(Sub(frmSchool) FindControl(Of RadioButton)(frmSchool, "rdbtnHolidayEveryYear").PerformClick(),
+                                Sub(frmSchool)
+                                    Dim grdHolidays As DataGridView = FindControl(Of DataGridView)(frmSchool, "dgvHolidayGridData")
+                                    grdHolidays.Rows(0).Selected = True
+                                    ClickRowHeader(grdHolidays, 1)
+                                    ClickButton(frmSchool, "btnDeleteHoliday")
+                                    ClickButton(frmSchool, "btnCancelHolidayDeletion")
+                                    ClickButton(frmSchool, "btnSaveHolidays")
+                                End Sub)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim ltHolidays As New List(Of HolidayInfo) From {New HolidayInfo(-1, "Christmas", New Date(9000, 12, 25), 1),
+                                                             New HolidayInfo(-1, "Boxing Day", New Date(9000, 12, 26), 1)}
+            Assert.True(New clsDataSource().SaveHolidays(ltHolidays))
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Dim objData As New clsDataSource
+            Assert.Equal(2, objData.GetHolidayOfSortedDatesList(9000).Count)
+            Assert.Null(objData.GetHolidayOfSortedDatesList(Today.Year))
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheCalendarMovesToNextYearAndBackToThisMonth()
         Using objRoot As New TestRoot(True)
             Dim frmMain As Form = StartLicensed(objRoot)
@@ -713,8 +763,8 @@ Public Class MainFormTests
                                 Sub(frmAccount)
                                     frmAccount.Controls.Find("txtboxUsername", True)(0).Text = "office"
                                     FindControl(Of RadioButton)(frmAccount, "rdbtnAlarmUser").Checked = True
-                                    frmAccount.Controls.Find("txtboxPassword", True)(0).Text = "bell1"
-                                    frmAccount.Controls.Find("txtboxRetypedPassword", True)(0).Text = "bell1"
+                                    frmAccount.Controls.Find("txtboxPassword", True)(0).Text = "Bell1"
+                                    frmAccount.Controls.Find("txtboxRetypedPassword", True)(0).Text = "Bell1"
                                     ClickButton(frmAccount, "btnSave")
                                 End Sub)
             Dim frmMain As Form = StartLicensed(objRoot)
@@ -725,6 +775,45 @@ Public Class MainFormTests
             Dim objUser As User = New clsDataSource().GetUserList().Find(Function(u) u.Username = "office")
             Assert.Equal(2, objUser.UserType)
             Assert.Equal("bell1", objUser.Password)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub APasswordTypedWithCapitalsLogsInAtStart()
+        Using objRoot As New TestRoot(True)
+            objRoot.OpenData()
+            objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
+            objRoot.Execute("UPDATE SystemInfo SET Verifying_User = 1")
+            objRoot.DialogHandler = Sub(frmLogin)
+                                        frmLogin.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
+                                        frmLogin.Controls.Find("txtboxPassword", True)(0).Text = "ChangeMe"
+                                        ClickButton(frmLogin, "btnLogin")
+                                    End Sub
+            Dim frmMain As New norbeRen
+            frmMain.Show()
+            Application.DoEvents()
+
+            Assert.Empty(objRoot.Messages)
+            Assert.False(frmMain.IsDisposed)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANewRelayPortPickedInTheSystemSettingsIsSaved()
+        Using objRoot As New TestRoot(True)
+            Dim strPort As String = IO.Ports.SerialPort.GetPortNames()(0)
+            objRoot.DialogSteps(AddressOf LogInAsAdministrator,
+                                Sub(frmSettings) FindControl(Of CheckBox)(frmSettings, "chkboxChangePort").Checked = True,
+                                Sub(frmSettings) FindControl(Of ComboBox)(frmSettings, "cmboxComPortList").SelectedItem = strPort,
+                                Sub(frmSettings) ClickButton(frmSettings, "btnSave"))
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSystemSettings")
+
+            Assert.Equal("Please make sure that the USB Serial Port in Device Manager on the computer is configured accordingly." & vbCrLf & "Otherwise the bell would not work.", objRoot.Messages(0))
+            Assert.Equal(strPort, New clsDataSource().GetSystemInfoData().RelayPort)
             frmMain.Close()
         End Using
     End Sub
