@@ -209,6 +209,7 @@ Partial Public Class norbeRen
                         Next
                         dgvAlarmPattern.DataSource = ltAlarmRingGapPairs
                         nudAlarmRepeatNo.Value = CDec(strMelodySegments(intPartNo).Remove(0, 1))
+                        nudSegmentNo.Value = intPartNo
                     Else
                         Dim strAudioFile As String = strMelodySegments(0)
                         ' An audio pattern is "file|#n", so segment 1 is the repeat count with its

@@ -420,7 +420,7 @@ Partial Class norbeRen
                 ' Finally.
                 myStream = openFileDialog1.OpenFile()
                 If (myStream IsNot Nothing) Then
-                    Dim strFileAndPath As String = openFileDialog1.FileName
+                    Dim strFileAndPath As String = openFileDialog1.FileName.Replace("/", "\")
                     If String.IsNullOrEmpty(strFileAndPath) Then
                         MessageBox.Show("The selected file name is empty.")
                         Exit Sub
@@ -428,10 +428,11 @@ Partial Class norbeRen
                         ' The chosen file must sit directly in the audio folder. For example, with
                         ' folder Audio, picking Audio\Sub\bell.mp3 gives bell.mp3, and
                         ' Audio\bell.mp3 does not equal the full name, so the file is rejected.
-                        ' This relies on strAudioFileFolderPath not ending in a separator.
+                        ' This relies on strAudioFileFolderPath not ending in a separator. Both are
+                        ' compared with "\" separators, as Mono's dialog and folder give "/".
                         Dim arrayString() As String = strFileAndPath.Split("\")
                         Dim strFileNameOnly As String = arrayString(arrayString.Length - 1)
-                        If strFileAndPath <> strAudioFileFolderPath & "\" & strFileNameOnly Then
+                        If strFileAndPath <> (strAudioFileFolderPath & "\" & strFileNameOnly).Replace("/", "\") Then
                             MsgBox("The selected file " & strFileNameOnly & " is not in the right folder." & vbCrLf & "Please move the file to the " & strAudioFileFolderPath & " folder.")
                             btnCancelEditingAlarm.Enabled = False
                             btnSaveAlarmSettings.Enabled = False

@@ -388,6 +388,59 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AViewedAlarmKeepsItsPairsAndFewerPairsAreSaved()
+        Using objRoot As New TestRoot(True)
+            Assert.True(objRoot.OpenData().SaveEmergencyAlarm("Evacuate", "5+2|3+1|#4", True))
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim grdPattern As DataGridView = frmMain.Controls.Find("dgvAlarmPattern", True)(0)
+
+            FindControl(Of ListBox)(frmMain, "lstboxAlarmAndAllClearNames").SelectedItem = "Evacuate"
+            ClickOnTab(frmMain, "tbAlarms", "btnViewAlarmDetails")
+            FindControl(Of NumericUpDown)(frmMain, "nudAlarmRepeatNo").Value = 5
+            ClickButton(frmMain, "btnSaveAlarmSettings")
+            Assert.Equal("5+2|3+1|#5", New clsDataSource().GetAlarmRowByNameAndType("Evacuate", True)("Alarm_Pattern"))
+
+            ' With the second pair's cell current, the pair count lowered to one.
+            ClickCell(grdPattern, 0, 1)
+            FindControl(Of NumericUpDown)(frmMain, "nudSegmentNo").Value = 1
+            ClickButton(frmMain, "btnSaveAlarmSettings")
+            Assert.Equal(1, grdPattern.RowCount)
+            Assert.Equal("5+2|#5", New clsDataSource().GetAlarmRowByNameAndType("Evacuate", True)("Alarm_Pattern"))
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnAudioFilePickedInTheMusicsFolderIsTaken()
+        Using objRoot As New TestRoot(True)
+            IO.Directory.CreateDirectory(IO.Path.Combine(objRoot.Root, "Musics"))
+            IO.File.WriteAllText(IO.Path.Combine(objRoot.Root, "Musics", "siren.mp3"), "")
+            objRoot.DialogHandler = Sub(frmOpen)
+                                        ' The file dialog's name box is its one empty combo box.
+                                        Dim ltControls As New List(Of Control) From {frmOpen}
+                                        Dim intNext As Integer = 0
+                                        Do While intNext < ltControls.Count
+                                            ltControls.AddRange(ltControls(intNext).Controls.Cast(Of Control))
+                                            intNext += 1
+                                        Loop
+                                        ltControls.First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = "siren.mp3"
+                                        ltControls.OfType(Of Button).First(Function(c) c.Text = "Open").PerformClick()
+                                    End Sub
+            objRoot.OpenData()
+            objRoot.Execute("UPDATE SystemInfo SET Alarm_Device_Type = 3")
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbAlarms", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnAudioAlarm").Checked = True
+            ClickButton(frmMain, "btnNewAlarm")
+            ClickButton(frmMain, "btnSelectAudioFile")
+
+            Assert.Equal("siren.mp3", ControlText(frmMain, "txtboxSelectedAudioFile"))
+            frmMain.Close()
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The Term tab job: a template day applied to a whole term from the term grid's corner.
     ''' </summary>
