@@ -68,7 +68,7 @@ Public Class fclsRegistrationAndActivation
     Private Sub btnGoOnline_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGoOnline.Click
         Dim psi As New ProcessStartInfo("http://www.school.example")
         Try
-            Process.Start(psi)
+            OpenWithDesktop(psi.FileName)
         Catch ex As Exception
             Process.Start("iexplore.exe", psi.FileName)
         End Try

@@ -25,10 +25,10 @@ Public Class fclsWelcome
             ' are appended with one.
             Dim strSetupManualPath As String = str_iBellRoot & "\Setup and User Manual"
             If System.IO.Directory.Exists(strSetupManualPath) Then
-                If System.IO.File.Exists(strSetupManualPath & "\iBell Plus User Manual.pdf") Then
+                If System.IO.File.Exists(strSetupManualPath & "\drameLio Plus User Manual.pdf") Then
                     ' Opens the PDF with its associated viewer; if none is registered or the
                     ' launch fails, Catch handles it and False is returned.
-                    Process.Start(strSetupManualPath & "\iBell Plus User Manual.pdf")
+                    OpenWithDesktop(strSetupManualPath & "\drameLio Plus User Manual.pdf")
                     bReturn = True
                 Else
                     MessageBox.Show("The User Manual file was not found in " & strSetupManualPath, "Open iBell User Manual", MessageBoxButtons.OK, MessageBoxIcon.Error)

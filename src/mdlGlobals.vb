@@ -707,6 +707,19 @@ Public Module mdl_Globals
             .SetValue(cmbBox, cmbBox.FindStringExact(cmbBox.Text))
     End Sub
 
+    ''' <summary>
+    ''' Opens a document or a web address with the program the desktop has for it. Mono does not
+    ''' hand them to the desktop's opener, so there xdg-open is given them, with the platform's
+    ''' separators.
+    ''' </summary>
+    Public Sub OpenWithDesktop(ByVal strTarget As String)
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            Process.Start(strTarget)
+        Else
+            Process.Start("xdg-open", """" & strTarget.Replace("\"c, IO.Path.DirectorySeparatorChar) & """")
+        End If
+    End Sub
+
 #End Region
 
 #End Region

@@ -319,12 +319,12 @@ Partial Public Class norbeRen
     Private Sub btnOpenManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenManual.Click
         Try
             ' The folder and the file are checked separately so each gets its own message.
-            ' Process.Start opens the PDF with whatever application is associated with it.
+            ' The PDF opens with whatever application the desktop associates with it.
             Dim strManualFolder As String = str_drameLioRoot & "\" & "Setup and User Manual"
             If System.IO.Directory.Exists(strManualFolder) Then
                 Dim strUserManual As String = strManualFolder & "\" & "drameLio Plus User Manual.pdf"
                 If System.IO.File.Exists(strUserManual) Then
-                    System.Diagnostics.Process.Start(strUserManual)
+                    OpenWithDesktop(strUserManual)
                 Else
                     objMessage.DisplayAndLog("The User Manual file was not found in " & strManualFolder)
                 End If
@@ -447,7 +447,7 @@ Partial Public Class norbeRen
             ' lines are present.
             lstboxLog.HorizontalScrollbar = True
         Else
-            lstboxLog.Text = "The log file is empty."
+            lstboxLog.Items.Add("The log file is empty.")
         End If
         Return blnFound
     End Function    'OpenLogFile
@@ -458,7 +458,7 @@ Partial Public Class norbeRen
     Private Sub lnklblVisit_drameLioWebsite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnklblVisit_drameLioWebsite.LinkClicked
         ' Marks the link as visited before the site is opened in the default browser.
         lnklblVisit_drameLioWebsite.LinkVisited = True
-        System.Diagnostics.Process.Start("http://www.alarm-systems.example")
+        OpenWithDesktop("http://www.alarm-systems.example")
     End Sub     'lnklblVisit_drameLioWebsite_LinkClicked
 
 

@@ -17,6 +17,7 @@ Partial Public Class norbeRen
             strAudioFileFolderPath = str_drameLioRoot & "\Musics"
             objMessage = New clsSchedulerMessage(str_drameLioRoot)
             fntLicenseStatement = lblLicenseStatement.Font
+            lblVersion.Text = lblVersion.Text & gcstrVersion
 
             ' A licence check that fails may still return True after it has asked to close.
             If Not ValidateLicenseAndActivation() Then

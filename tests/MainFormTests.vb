@@ -801,6 +801,46 @@ Public Class MainFormTests
 
             Dim lstLog As ListBox = frmMain.Controls.Find("lstboxLog", True)(0)
             Assert.Contains(lstLog.Items.Cast(Of String)(), Function(strLine) strLine.StartsWith("BuildDataSource(): 13 tables were loaded"))
+
+            ' An empty alarm log says so.
+            Dim strAlarmLogs As String = IO.Path.Combine(objRoot.Root, "Log Files", "Alarm Log")
+            IO.Directory.CreateDirectory(strAlarmLogs)
+            IO.File.WriteAllText(IO.Path.Combine(strAlarmLogs, "empty.log"), "")
+            FindControl(Of RadioButton)(frmMain, "rdbtnAlarmLog").PerformClick()
+            FindControl(Of ComboBox)(frmMain, "cmboxLogFileList").SelectedIndex = 0
+            Assert.Equal(New Object() {"The log file is empty."}, lstLog.Items.Cast(Of Object)().ToArray())
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The Help tab: the version shows, and the manual and the website go to the desktop's opener,
+    ''' here a stand-in first on PATH that records what it is given.
+    ''' </summary>
+    <Fact>
+    Public Sub TheHelpTabShowsTheVersionAndOpensTheManualAndTheWebsite()
+        Using objRoot As New TestRoot(True)
+            Dim strOpener As String = IO.Path.Combine(IO.Path.GetTempPath(), "norbeRen-opener-" & Guid.NewGuid().ToString("N"))
+            Dim strOpened As String = IO.Path.Combine(strOpener, "opened")
+            IO.Directory.CreateDirectory(strOpener)
+            IO.File.WriteAllText(IO.Path.Combine(strOpener, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & strOpened & "'" & vbLf)
+            Process.Start("chmod", "+x " & IO.Path.Combine(strOpener, "xdg-open")).WaitForExit()
+            Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+            Environment.SetEnvironmentVariable("PATH", strOpener & ":" & strPath)
+            Dim frmMain As Form = StartLicensed(objRoot)
+
+            Assert.Equal("Version: iBell Plus v2.0", ControlText(frmMain, "lblVersion"))
+            ClickOnTab(frmMain, "tbHelp", "btnOpenManual")
+            RaiseControlEvent(FindControl(Of LinkLabel)(frmMain, "lnklblVisit_drameLioWebsite"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+            Dim dtWait As Date = Now.AddSeconds(10)
+            Do While (Not IO.File.Exists(strOpened) OrElse IO.File.ReadAllLines(strOpened).Length < 2) And Now < dtWait
+                Threading.Thread.Sleep(100)
+            Loop
+            Environment.SetEnvironmentVariable("PATH", strPath)
+
+            Assert.Empty(objRoot.Messages)
+            Assert.Equal(New String() {objRoot.Root & "/Setup and User Manual/drameLio Plus User Manual.pdf", "http://www.alarm-systems.example"},
+                         IO.File.ReadAllLines(strOpened))
             frmMain.Close()
         End Using
     End Sub
