@@ -19,16 +19,16 @@ Friend Class MyDataGridView
     ''' </summary>
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
         Dim objHit As HitTestInfo = HitTest(e.X, e.Y)
-        Dim blnHeader As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing AndAlso _
-            (objHit.Type = DataGridViewHitTestType.RowHeader Or objHit.Type = DataGridViewHitTestType.TopLeftHeader)
-        If blnHeader Then
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso _
+            (objHit.Type = DataGridViewHitTestType.RowHeader Or objHit.Type = DataGridViewHitTestType.TopLeftHeader) Then
             If objHit.RowIndex >= 0 Then SetCurrentCellAddressCore(0, objHit.RowIndex, False, False, True)
+            ' As on Windows, the click comes before the release.
+            If e.Button = MouseButtons.Left Then
+                CType(Events(GridEventKey("CellClickEvent")), DataGridViewCellEventHandler)?.Invoke(Me, New DataGridViewCellEventArgs(-1, objHit.RowIndex))
+            End If
             CType(Events(GridEventKey("CellMouseUpEvent")), DataGridViewCellMouseEventHandler)?.Invoke(Me, New DataGridViewCellMouseEventArgs(-1, objHit.RowIndex, e.X, e.Y, e))
         End If
         MyBase.OnMouseUp(e)
-        If blnHeader And e.Button = MouseButtons.Left Then
-            CType(Events(GridEventKey("CellClickEvent")), DataGridViewCellEventHandler)?.Invoke(Me, New DataGridViewCellEventArgs(-1, objHit.RowIndex))
-        End If
     End Sub
 
     ''' <summary>
@@ -46,6 +46,9 @@ Friend Class MyDataGridView
         End Set
     End Property
 
+    ''' <summary>
+    ''' The key under which DataGridView keeps the handlers of the named event.
+    ''' </summary>
     Private Function GridEventKey(ByVal strName As String) As Object
         Return GetType(DataGridView).GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
     End Function
