@@ -872,20 +872,25 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The main form started with a login required, answered as the administrator with the given
+    ''' password.
+    ''' </summary>
+    Private Function StartWithLogin(ByVal objRoot As TestRoot, ByVal strPassword As String) As Form
+        objRoot.OpenData()
+        objRoot.Execute("UPDATE SystemInfo SET Verifying_User = 1")
+        objRoot.DialogHandler = Sub(frmLogin)
+                                    frmLogin.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
+                                    frmLogin.Controls.Find("txtboxPassword", True)(0).Text = strPassword
+                                    ClickButton(frmLogin, "btnLogin")
+                                End Sub
+        Return StartLicensed(objRoot)
+    End Function
+
     <Fact>
     Public Sub APasswordTypedWithCapitalsLogsInAtStart()
         Using objRoot As New TestRoot(True)
-            objRoot.OpenData()
-            objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
-            objRoot.Execute("UPDATE SystemInfo SET Verifying_User = 1")
-            objRoot.DialogHandler = Sub(frmLogin)
-                                        frmLogin.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
-                                        frmLogin.Controls.Find("txtboxPassword", True)(0).Text = "ChangeMe"
-                                        ClickButton(frmLogin, "btnLogin")
-                                    End Sub
-            Dim frmMain As New norbeRen
-            frmMain.Show()
-            Application.DoEvents()
+            Dim frmMain As Form = StartWithLogin(objRoot, "ChangeMe")
 
             Assert.Empty(objRoot.Messages)
             Assert.False(frmMain.IsDisposed)
@@ -914,17 +919,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub TheLoginRefusesAWrongPasswordAndTheProgramCloses()
         Using objRoot As New TestRoot(True)
-            objRoot.OpenData()
-            objRoot.Execute("INSERT INTO SchoolInfo (School_Name, Office_Email, MOE_No) VALUES ('Kowhai School', 'office@kowhai.school.nz', 1234)")
-            objRoot.Execute("UPDATE SystemInfo SET Verifying_User = 1")
-            objRoot.DialogHandler = Sub(frmLogin)
-                                        frmLogin.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
-                                        frmLogin.Controls.Find("txtboxPassword", True)(0).Text = "wrong"
-                                        ClickButton(frmLogin, "btnLogin")
-                                    End Sub
-            Dim frmMain As New norbeRen
-            frmMain.Show()
-            Application.DoEvents()
+            Dim frmMain As Form = StartWithLogin(objRoot, "wrong")
 
             Assert.Equal("Invalid username or password.", objRoot.Messages(0))
             Assert.Contains("The user was not verified. The application is closing.", objRoot.Messages)
