@@ -384,9 +384,9 @@ Partial Public Class norbeRen
                 If Not (ltLogFiles Is Nothing) Then
                     Dim strPathArray() As String
                     For Each strFilePath As String In ltLogFiles
-                        ' The shown name is the part after the last backslash. For example,
-                        ' "Root\Log Files\Alarm Log\today.log" becomes "today.log".
-                        strPathArray = Split(strFilePath, "\")
+                        ' The shown name is the part after the last separator, "\" or Mono's "/".
+                        ' For example, "Root\Log Files\Alarm Log/today.log" becomes "today.log".
+                        strPathArray = Split(strFilePath.Replace("/", "\"), "\")
                         strFileName = strPathArray(strPathArray.Length - 1)
 
                         'Save the file name to the combobox

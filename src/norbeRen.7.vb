@@ -594,6 +594,7 @@ Partial Public Class norbeRen
         ' is reset in SelectedIndexChanged and in day-grid clicks.
         If blnTemplateNameClicked = False Then
             cmboxTemplateName.Text = ""
+            FollowComboText(cmboxTemplateName)
             btnCreateTemplate.Enabled = False
             blnTemplateNameClicked = True
         End If

@@ -151,6 +151,21 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
+    ''' Saves the template day "Normal" and the template week "Week A" of it on Monday; gives the
+    ''' week's ID.
+    ''' </summary>
+    Private Function SaveTemplateWeekA() As Integer
+        Dim objData As New clsDataSource
+        SaveTemplateDayNormal("Start@8:30 a.m.^5|")
+        Dim objWeek As New TemplateData
+        objWeek.Type = TemplateType.Week
+        objWeek.Name = "Week A"
+        objWeek.Settings = objData.GetTemplateDataList(1)(0).ID & "_-1_-1_-1_-1_-1_-1_"
+        Assert.True(objData.SaveTemplate(objWeek))
+        Return objData.GetTemplateDataList(2)(0).ID
+    End Function
+
+    ''' <summary>
     ''' Shows the template days on the Template tab, read afresh, and selects the first.
     ''' </summary>
     Private Sub SelectFirstTemplateDay(ByVal frmMain As Form)
@@ -234,6 +249,25 @@ Public Class MainFormTests
             ClickButton(frmMain, "btnDayDelete")
             ClickButton(frmMain, If(Today.DayOfYear > 1, "btnDayLeftArrow", "btnDayRightArrow"))
             Assert.Contains("Would you like to save data on " & Today.ToString("d") & "?", objRoot.Messages)
+            Assert.Equal("Lunch@12:30 p.m.^5|", TodaysBells())
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TwoRowsChosenByTheirRowHeadersAreBothDeleted()
+        Using objRoot As New TestRoot(True)
+            Dim frmMain As Form = StartOnThreeBells(objRoot)
+            Dim grdDay As DataGridView = frmMain.Controls.Find("MyDataGridViewDay", True)(0)
+            objRoot.Answer = DialogResult.Yes
+
+            ClickRowHeader(grdDay, 0)
+            ' Shift+click on the second row's header: the press keeps the first row selected.
+            ClickRowHeader(grdDay, 1)
+            ClickButton(frmMain, "btnDayDelete")
+            ClickButton(frmMain, "btnDaySave")
+
+            Assert.Equal("Are you sure you want to delete the 2 rows of bell settings?", objRoot.Messages(0))
             Assert.Equal("Lunch@12:30 p.m.^5|", TodaysBells())
             frmMain.Close()
         End Using
@@ -442,14 +476,17 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' The Term tab job: a template day applied to a whole term from the term grid's corner.
+    ''' The Term tab job: a template day applied to weeks chosen by their row headers, then to the
+    ''' whole term from the term grid's corner.
     ''' </summary>
     <Fact>
-    Public Sub ATemplateDayAppliedOnTheTermGridFillsTheTerm()
+    Public Sub ATemplateDayAppliedOnTheTermGridFillsTheChosenWeeksThenTheTerm()
         Using objRoot As New TestRoot(True)
             Dim objData As New clsDataSource
             Dim frmMain As Form = StartLicensed(objRoot)
+            ' The term starts on a Monday, so each week row holds one of its Mondays.
             Dim dtStart As New Date(Today.Year + 1, 2, 1)
+            dtStart = dtStart.AddDays((8 - dtStart.DayOfWeek) Mod 7)
             SaveTerm1(dtStart)
             SaveTemplateDayNormal("Start@8:30 a.m.^5|")
             objRoot.DialogHandler = Sub(frmApply)
@@ -459,10 +496,20 @@ Public Class MainFormTests
                                     End Sub
 
             ClickOnTab(frmMain, "tbSemester", "btnThisOrNextYear")
-            RightClickCorner(FindControl(Of DataGridView)(frmMain, "MyDataGridViewSemester"))
+            Dim grdTerm As DataGridView = FindControl(Of DataGridView)(frmMain, "MyDataGridViewSemester")
+            ' Week 2 clicked, week 3 Shift+clicked, then a right click on a chosen week.
+            ClickRowHeader(grdTerm, 1)
+            ClickRowHeader(grdTerm, 2)
+            ClickRowHeader(grdTerm, 2, MouseButtons.Right)
+            Dim objKey As New DayBellData
+            For Each intDay As Integer In New Integer() {0, 7, 14, 21}
+                objKey.BellDate = dtStart.AddDays(intDay)
+                Assert.Equal(If(intDay = 7 Or intDay = 14, "Start@8:30 a.m.^5|", ""), objData.GetDayBellData(objKey).BellSettings)
+            Next
+
+            RightClickCorner(grdTerm)
 
             Assert.Contains("The template has been applied to this term.", objRoot.Messages)
-            Dim objKey As New DayBellData
             objKey.BellDate = dtStart.AddDays(29)
             Assert.Equal("Start@8:30 a.m.^5|", objData.GetDayBellData(objKey).BellSettings)
             frmMain.Close()
@@ -478,13 +525,7 @@ Public Class MainFormTests
         Using objRoot As New TestRoot(True)
             Dim objData As New clsDataSource
             Dim frmMain As Form = StartLicensed(objRoot)
-            SaveTemplateDayNormal("Start@8:30 a.m.^5|")
-            Dim objWeek As New TemplateData
-            objWeek.Type = TemplateType.Week
-            objWeek.Name = "Week A"
-            objWeek.Settings = objData.GetTemplateDataList(1)(0).ID & "_-1_-1_-1_-1_-1_-1_"
-            Assert.True(objData.SaveTemplate(objWeek))
-            Dim intWeekID As Integer = objData.GetTemplateDataList(2)(0).ID
+            Dim intWeekID As Integer = SaveTemplateWeekA()
             objRoot.Answer = DialogResult.Yes
 
             CreateTemplate(frmMain, "rdbtnTerm", "Term A")
@@ -503,6 +544,36 @@ Public Class MainFormTests
 
             Assert.Equal(New List(Of String) From {"Row 1 is empty. Are you sure you want to leave the whole week blank?", "Template Settings has been saved in database."}, objRoot.Messages)
             Assert.Equal("-1_" & intWeekID & "_", objData.GetTemplateDataList(3).Find(Function(t) t.Name = "Term A").Settings)
+            frmMain.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ATemplateTermPickedAgainAfterItsNameBoxIsClickedShowsItsWeeks()
+        Using objRoot As New TestRoot(True)
+            Dim objData As New clsDataSource
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Dim objTerm As New TemplateData
+            objTerm.Type = TemplateType.Term
+            objTerm.Name = "Term T"
+            objTerm.Settings = SaveTemplateWeekA() & "_-1_"
+            Assert.True(objData.SaveTemplate(objTerm))
+            Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
+            Dim cmbName As ComboBox = FindControl(Of ComboBox)(frmMain, "cmboxTemplateName")
+
+            FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
+            FindControl(Of RadioButton)(frmMain, "rdbtnTerm").Checked = True
+            cmbName.SelectedItem = "Term T"
+            ClickCell(grdTerm, 0, 1)
+            FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
+            ClickButton(frmMain, "btnTemplateSave")
+            ' The save leaves the box on its prompt; the term is picked, its box clicked, then picked again.
+            cmbName.SelectedItem = "Term T"
+            RaiseControlEvent(cmbName, "OnClick", EventArgs.Empty)
+            cmbName.SelectedItem = "Term T"
+
+            Assert.Equal("Term T", cmbName.Text)
+            Assert.Equal(New Object() {"Week A", "Week A", ""}, grdTerm.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).ToArray())
             frmMain.Close()
         End Using
     End Sub
@@ -807,6 +878,7 @@ Public Class MainFormTests
             IO.Directory.CreateDirectory(strAlarmLogs)
             IO.File.WriteAllText(IO.Path.Combine(strAlarmLogs, "empty.log"), "")
             FindControl(Of RadioButton)(frmMain, "rdbtnAlarmLog").PerformClick()
+            Assert.Equal("empty.log", FindControl(Of ComboBox)(frmMain, "cmboxLogFileList").Items(0))
             FindControl(Of ComboBox)(frmMain, "cmboxLogFileList").SelectedIndex = 0
             Assert.Equal(New Object() {"The log file is empty."}, lstLog.Items.Cast(Of Object)().ToArray())
             frmMain.Close()

@@ -21,7 +21,13 @@ Friend Class MyDataGridView
         Dim objHit As HitTestInfo = HitTest(e.X, e.Y)
         If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso _
             (objHit.Type = DataGridViewHitTestType.RowHeader Or objHit.Type = DataGridViewHitTestType.TopLeftHeader) Then
-            If objHit.RowIndex >= 0 Then SetCurrentCellAddressCore(0, objHit.RowIndex, False, False, True)
+            If objHit.RowIndex >= 0 Then
+                ' Mono moves the current cell as a plain click does, dropping the rows chosen with
+                ' Shift or Ctrl; Windows keeps them, so they are selected again.
+                Dim ltSelectedRows As New List(Of DataGridViewRow)(SelectedRows.Cast(Of DataGridViewRow))
+                SetCurrentCellAddressCore(0, objHit.RowIndex, False, False, True)
+                ltSelectedRows.ForEach(Sub(objRow) objRow.Selected = True)
+            End If
             ' As on Windows, the click comes before the release.
             If e.Button = MouseButtons.Left Then
                 CType(Events(GridEventKey("CellClickEvent")), DataGridViewCellEventHandler)?.Invoke(Me, New DataGridViewCellEventArgs(-1, objHit.RowIndex))
