@@ -351,7 +351,7 @@ Partial Public Class norbeRen
             ' and indexes 0 to 2 give three rows.
             intTotalWeeks = arrWeeksOnSameLineID.Length - 2
 
-            If intTotalWeeks > 0 Then
+            If intTotalWeeks >= 0 Then
                 Dim intTotalWeeksFromID() As String = {"-1"}
 
                 For intIndex = 0 To intTotalWeeks

@@ -556,7 +556,7 @@ Public Class MainFormTests
             Dim objTerm As New TemplateData
             objTerm.Type = TemplateType.Term
             objTerm.Name = "Term T"
-            objTerm.Settings = SaveTemplateWeekA() & "_-1_"
+            objTerm.Settings = SaveTemplateWeekA() & "_"
             Assert.True(objData.SaveTemplate(objTerm))
             Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
             Dim cmbName As ComboBox = FindControl(Of ComboBox)(frmMain, "cmboxTemplateName")
@@ -564,6 +564,8 @@ Public Class MainFormTests
             FindControl(Of TabControl)(frmMain, "tbTabs").SelectedTab = frmMain.Controls.Find("tbTemplate", True)(0)
             FindControl(Of RadioButton)(frmMain, "rdbtnTerm").Checked = True
             cmbName.SelectedItem = "Term T"
+            ' A term of one week shows it, then a blank row.
+            Assert.Equal(New Object() {"Week A", ""}, grdTerm.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).ToArray())
             ClickCell(grdTerm, 0, 1)
             FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
             ClickButton(frmMain, "btnTemplateSave")
