@@ -377,8 +377,8 @@ Public Class clsDataSource
         Dim blnFindResult As Boolean = False
         Dim intID As Integer
         Dim dtTemplateDayDocBase As New DataTable
-        dtTemplateDayDocBase = GetDataTable("Template Day")
-        If IsDBNull(dtTemplateDayDocBase) Then
+        dtTemplateDayDocBase = GetDataTable("TemplateDay")
+        If dtTemplateDayDocBase Is Nothing Then
             objMessage.DisplayAndLog("IsTheTemplateDayInUse() Error: Template Day table was not found in DataSet.")
             Return blnTemplateDayInUse
         End If
@@ -1572,6 +1572,7 @@ Public Class clsDataSource
         Try
             Dim objYearIndexData As New YearIndexData
             objYearIndexData.Mode = 5
+            objYearIndexData.Year = intYearNo
             If UpdateYearIndex(objYearIndexData) Then
                 blnOK = True
             Else
@@ -2217,10 +2218,12 @@ Public Class clsDataSource
                             blnOK = False
                             objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of TemplateWeek ID " & _
                                 strWeekIDStrings(intCounter) & " in TemplateTerm was not found.")
+                            Return blnOK
                         ElseIf String.IsNullOrEmpty(rowDataRow.Item("Day_IDs")) Then
                             blnOK = False
                             objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of TemplateWeek ID " & _
                                 strWeekIDStrings(intCounter) & " in TemplateTerm was not found.")
+                            Return blnOK
                         End If
                         strDayIDStrings = Split(rowDataRow.Item("Day_IDs"), "_")
                         ltTempDayBellList = New List(Of String)
@@ -2402,7 +2405,7 @@ Public Class clsDataSource
                 Continue For
             End If
 
-            If rwCompositeTemplate.Item(strElementName).ToString.Contains(intTemplateID) Then
+            If ("_" & rwCompositeTemplate.Item(strElementName).ToString).Contains("_" & intTemplateID & "_") Then
                 blnOK = True
                 Exit For
             End If

@@ -40,6 +40,7 @@ Public Class clsDayDrillInfo
     End Sub
 
     Public Sub New(ByVal rwDayDrillRow As DataRow)
+        ltDrills = New List(Of clsAlarmDrillPair)
         If (rwDayDrillRow Is Nothing) Or IsDBNull(rwDayDrillRow) Then
             MsgBox("clsDayDrillInfo New() Error: The day alarm drill data row is nothing or null.")
             Exit Sub
@@ -102,7 +103,8 @@ Public Class clsDayDrillInfo
 
     ''' <summary>
     ''' The text is rebuilt as "|pair|pair|" only while the list has pairs, which is the same format
-    ''' ExtractDrillPairs reads. With an empty list the last stored text is returned.
+    ''' ExtractDrillPairs reads. With an empty list the last stored text is returned, which Delete
+    ''' empties when it removes the last pair.
     ''' </summary>
     Public Property DayDrillsInString() As String
         Get
@@ -269,7 +271,7 @@ Public Class clsDayDrillInfo
     ''' <summary>
     ''' intMode 2 replaces the pair at EditedDrillIndex, 4 inserts a new pair in time order, and 6
     ''' adds the first pair to an empty list. It returns False after a message when a time equals or
-    ''' falls inside another pair's period.
+    ''' falls inside another pair's period, or when the period covers another pair.
     ''' </summary>
     Public Function Update(ByVal intMode As Integer, ByVal objDrill As clsAlarmDrillPair) As Boolean
         Try
@@ -300,7 +302,7 @@ Public Class clsDayDrillInfo
                         ' start or clear time is caught by the equality checks above. For example,
                         ' against 09:00-09:10, a start of 09:05 is rejected here, and a start of
                         ' 09:10 was already rejected above.
-                        If objDrill.StartTime > ltDrills(i).StartTime And objDrill.StartTime < ltDrills(i).ClearTime Then
+                        If CDate(objDrill.StartTime) > CDate(ltDrills(i).StartTime) And CDate(objDrill.StartTime) < CDate(ltDrills(i).ClearTime) Then
                             MsgBox("The start time is within the period of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
                         End If
@@ -312,8 +314,12 @@ Public Class clsDayDrillInfo
                             MsgBox("The clear time is the same as the clear time of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
                         End If
-                        If objDrill.ClearTime > ltDrills(i).StartTime And objDrill.ClearTime < ltDrills(i).ClearTime Then
+                        If CDate(objDrill.ClearTime) > CDate(ltDrills(i).StartTime) And CDate(objDrill.ClearTime) < CDate(ltDrills(i).ClearTime) Then
                             MsgBox("The clear time is within the period of the drill in row " & i + 1 & " in the drill list")
+                            Return (False)
+                        End If
+                        If CDate(objDrill.StartTime) < CDate(ltDrills(i).StartTime) And CDate(objDrill.ClearTime) > CDate(ltDrills(i).ClearTime) Then
+                            MsgBox("The period covers the drill in row " & i + 1 & " in the drill list")
                             Return (False)
                         End If
                     End If
@@ -326,7 +332,7 @@ Public Class clsDayDrillInfo
                             MsgBox("The start time is the same as the clear time of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
                         End If
-                        If objDrill.StartTime > ltDrills(i).StartTime And objDrill.StartTime < ltDrills(i).ClearTime Then
+                        If CDate(objDrill.StartTime) > CDate(ltDrills(i).StartTime) And CDate(objDrill.StartTime) < CDate(ltDrills(i).ClearTime) Then
                             MsgBox("The start time is within the period of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
                         End If
@@ -338,8 +344,12 @@ Public Class clsDayDrillInfo
                             MsgBox("The clear time is the same as the clear time of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
                         End If
-                        If objDrill.ClearTime > ltDrills(i).StartTime And objDrill.ClearTime < ltDrills(i).ClearTime Then
+                        If CDate(objDrill.ClearTime) > CDate(ltDrills(i).StartTime) And CDate(objDrill.ClearTime) < CDate(ltDrills(i).ClearTime) Then
                             MsgBox("The clear time is within the period of the drill in row " & i + 1 & " in the drill list")
+                            Return (False)
+                        End If
+                        If CDate(objDrill.StartTime) < CDate(ltDrills(i).StartTime) And CDate(objDrill.ClearTime) > CDate(ltDrills(i).ClearTime) Then
+                            MsgBox("The period covers the drill in row " & i + 1 & " in the drill list")
                             Return (False)
                         End If
                         ' In add mode the new pair goes before the first pair if it clears before
@@ -440,6 +450,7 @@ Public Class clsDayDrillInfo
     Public Function Delete(ByVal intIndex As Integer) As Boolean
         ltDrills.Remove(ltDrills(intIndex))
         intDrillNum = ltDrills.Count
+        If intDrillNum = 0 Then strDayDillsInString = ""
         Return (True)
     End Function
 

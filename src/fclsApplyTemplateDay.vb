@@ -73,6 +73,7 @@ Public Class fclsApplyTemplateDay
 
                 If rowTemplateDay Is Nothing Then
                     Me.DialogResult = Windows.Forms.DialogResult.Abort
+                    Exit Sub
 
                 Else
                     objDayData.BellPointer = 0

@@ -110,7 +110,7 @@ Public Class fclsLoginSchedulerPlus
         strLoginName = txtboxUsername.Text.Trim()
 
         '-- count separately for admin and other users
-        If (strLoginName = "administrator") Then
+        If (strLoginName.ToLower() = "administrator") Then
             blnIsAdminLogin = True
             intLoginCountAdmin = intLoginCountAdmin + 1
         Else
@@ -121,11 +121,12 @@ Public Class fclsLoginSchedulerPlus
         If (strLoginName.Length < 2 AndAlso intLoginCount >= 5) Then
             Me.DialogResult = Windows.Forms.DialogResult.Abort
             Me.Close()
+            Return
         End If
 
         strLoginName = strLoginName.ToLower()
 
-        strPassword = txtboxPassword.Text.Trim().ToLower()
+        strPassword = txtboxPassword.Text.Trim()
         blnIsValid = False
         Try
             For Each eachUser In ltUserList

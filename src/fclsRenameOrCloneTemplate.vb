@@ -113,6 +113,7 @@ Public Class fclsRenameOrCloneTemplate
                 MsgBox("Rename/Save As Error: the template of " & strOldName & " was not found in " & strTable & " data table.")
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Me.Close()
+                Exit Sub
             End If
 
             objTemplateData.Name = strNewName

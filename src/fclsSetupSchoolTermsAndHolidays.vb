@@ -451,6 +451,8 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
         objTermUnderChange.UnderChangeTermStart = Today.Date
         objTermUnderChange.UnderChangeTermEnd = Today.Date
       Else
+        dtPickerTermStartDate.Value = New DateTime(intCurrentTermYear, 1, 1)
+        dtPickerTermEndDate.Value = New DateTime(intCurrentTermYear, 1, 1)
         objTermUnderChange.UnderChangeTermStart = New DateTime(intCurrentTermYear, 1, 1)
         objTermUnderChange.UnderChangeTermEnd = New DateTime(intCurrentTermYear, 1, 1)
       End If
@@ -464,7 +466,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   End Sub
 
   Private Sub dtPickerTermStartDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtPickerTermStartDate.ValueChanged
-    If Not String.IsNullOrEmpty(cmboxTermNumberList.Text) Or cmboxTermNumberList.Text <> "Select or type." Then 'an term number is selected, so it is possible the term is in ltTermGridData
+    If Not String.IsNullOrEmpty(cmboxTermNumberList.Text) AndAlso cmboxTermNumberList.Text <> "Select or type." Then 'an term number is selected, so it is possible the term is in ltTermGridData
       btnSetOneTerm.Enabled = True
     Else
       btnSetOneTerm.Enabled = False
@@ -473,7 +475,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   End Sub
 
   Private Sub dtPickerTermEndDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtPickerTermEndDate.ValueChanged
-    If Not String.IsNullOrEmpty(cmboxTermNumberList.Text) Or cmboxTermNumberList.Text <> "Select or type." Then 'an term number is selected, so it is possible the term is in ltTermGridData
+    If Not String.IsNullOrEmpty(cmboxTermNumberList.Text) AndAlso cmboxTermNumberList.Text <> "Select or type." Then 'an term number is selected, so it is possible the term is in ltTermGridData
       btnSetOneTerm.Enabled = True
     Else
       btnSetOneTerm.Enabled = False
@@ -482,7 +484,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   End Sub
 
   Private Sub btnSetOneTerm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetOneTerm.Click
-    If Not String.IsNullOrEmpty(cmboxTermNumberList.Text) Or cmboxTermNumberList.Text <> "Select or type." Then
+    If Not String.IsNullOrEmpty(cmboxTermNumberList.Text) AndAlso cmboxTermNumberList.Text <> "Select or type." Then
       If SetOneTermChange() Then
         objTermUnderChange.Settled = True
         dgvTermGridData.ClearSelection()
@@ -745,7 +747,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     Return True
   End Function
 
-  Private Function CheckHolidayAgainstEveryYearList() As Boolean
+  Private Function CheckHolidayAgainstEveryYearList() As Integer
     If Not rdbtnHolidayEveryYear.Checked Then
       Dim ltHolidayEveryYear As List(Of HolidayGridData)
       ltHolidayEveryYear = New List(Of HolidayGridData)
@@ -757,10 +759,8 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
           Dim intDay As Integer = dtpckrHolidayDate.Value.Day
           Dim intMonth As Integer = dtpckrHolidayDate.Value.Month
           Dim strNameDate As String = intDay & "/" & intMonth
-          ' The text is built day first, so CDate reads it as intended only where the current
-          ' culture orders dates day/month/year. Year 9000 is the key under which every-year
-          ' holidays are stored.
-          dtYearlyCheck = CDate(strNameDate & "/" & 9000)
+          ' Year 9000 is the key under which every-year holidays are stored.
+          dtYearlyCheck = New Date(9000, intMonth, intDay)
           For intIndexNo = 0 To ltHolidayEveryYear.Count - 1
             If dtYearlyCheck = ltHolidayEveryYear(intIndexNo).GetDate Then
               If MessageBox.Show("A holiday named " & ltHolidayEveryYear(intIndexNo).Holiday & " already exits on the same date in every year. Are you sure you want to save it anyway?", _
@@ -769,14 +769,14 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
                                  MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 Return intHolidayError
               Else
-                Return intHolidayDuplicate
+                Return intHolidayOK
               End If
             End If
           Next
         End If
       End If
     End If
-    Return True
+    Return intHolidayOK
   End Function
 
   Private Function CheckHolidayNameAndDate(ByVal objHoliday As HolidayGridData) As Integer
@@ -1031,8 +1031,9 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
 
   ''' <summary>
   ''' Closing is never cancelled here. A failed save is reported and the window still closes.
+  ''' Not wired to Closing: fclsSetupSchoolYear_Closing already offers every unsaved change.
   ''' </summary>
-  Private Sub SetupSchoolTermsAndHolidays_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+  Private Sub SetupSchoolTermsAndHolidays_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
     If blnTermSaved = False Or blnHolidaySaved = False Then
       If blnTermSaved = False Then
         If MessageBox.Show("Do you want to save change to terms?", "Setup School Year", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
@@ -1168,6 +1169,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       blnSaved = True
     Else
       MsgBox("Error: Saving term settings failed.", MsgBoxStyle.OkOnly)
+      ltTermInfoList = objData.GetTermInfoList(intCurrentTermYear) 'the stored terms, for the next save
       Trace.WriteLine("ProcessAndSaveTermInfo(): Error: Saving term settings failed.")
       Trace.Flush()
     End If
@@ -1378,13 +1380,14 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       blnSaved = True
     Else
       mdl_Globals.objMessage.DisplayAndLog("SaveHolidayInfo(): Saving holidays failed. Please check database connection.")
+      ltHolidayInfoList = objData.GetHolidayOfSortedDatesList(intCurrentHolidayYear) 'the stored holidays, for the next save
       blnHolidaySaved = False
       blnSaved = False
     End If
 
-    ' For the every-year list, saving is followed by removal of same day-and-month holidays from
-    ' this year and next year. Its result becomes the return value.
-    If rdbtnHolidayEveryYear.Checked Then
+    ' For the every-year list, a successful save is followed by removal of same day-and-month
+    ' holidays from this year and next year. Its result becomes the return value.
+    If blnSaved AndAlso rdbtnHolidayEveryYear.Checked Then
       blnSaved = ProcessPostSavingEveryYearHolidays()
     End If
     If blnSaved Then btnSaveHolidays.Enabled = False

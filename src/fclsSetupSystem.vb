@@ -202,7 +202,7 @@ Public Class fclsSetupSystem
             Dim strUsername As String
             Dim strAccount As String
 
-            strUsername = txtboxUserName.Text.Trim
+            strUsername = txtboxUserName.Text.Trim.ToLower
             objFoundUser = New User
 
             For Each objUser As User In ltSortedUsers
@@ -394,7 +394,7 @@ Public Class fclsSetupSystem
             intUserClickCnt += 1
         End If
 
-        strPassword = txtboxPassword.Text.Trim.ToLower
+        strPassword = txtboxPassword.Text.Trim
         blnUserIsExist = False
         blnPasswordIsCorrect = False
 
@@ -672,7 +672,7 @@ Public Class fclsSetupSystem
 
             intSelectedIndex = lstboxUsers.Items.IndexOf(lstboxUsers.SelectedItem)
             objCurrentUser = ltSortedUsers(intSelectedIndex)
-            If blnIsAdminLogin And (objCurrentUser.Username = txtboxUserName.Text.Trim) Then
+            If blnIsAdminLogin And (objCurrentUser.Username = txtboxUserName.Text.Trim.ToLower) Then
                 btnRemoveAccount.Enabled = False
             Else
                 btnRemoveAccount.Enabled = True
@@ -720,7 +720,7 @@ Public Class fclsSetupSystem
 
         blnSendRequest = False
 
-        If blnSystemInfoChanged Or objSystemData.ID = -1 Then
+        If blnSystemInfoChanged OrElse objSystemData.ID = -1 Then
             If Not ValidateSystemInfo() Then
                 Exit Sub
             End If
@@ -857,6 +857,7 @@ Public Class fclsSetupSystem
                     MsgBox("Changes have been saved.")
                 Else
                     MsgBox("Saving changes failed.")
+                    Return False
                 End If
             End If
         End If
@@ -885,7 +886,7 @@ Public Class fclsSetupSystem
         arrComPortList = IO.Ports.SerialPort.GetPortNames()
 
         For Each strComToAdd In arrComPortList
-            cmboxComPortList.Items.Add(strComToAdd)
+            If Not cmboxComPortList.Items.Contains(strComToAdd) Then cmboxComPortList.Items.Add(strComToAdd)
         Next
 
         If cmboxComPortList.Items.Count > 0 Then

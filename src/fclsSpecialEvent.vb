@@ -137,7 +137,7 @@ Public Class fclsSpecialEvent
         End If
 
         ' Backspace stays allowed so an over-long title can still be shortened.
-        If txtboxTitle.Text.Length > 25 AndAlso Asc(e.KeyChar) <> Keys.Back Then 'when the length exceeds the max
+        If txtboxTitle.Text.Length >= 25 AndAlso Asc(e.KeyChar) <> Keys.Back Then 'when the length reaches the max
             Beep()
             e.Handled = True
             WarnTitle += 1
@@ -181,7 +181,7 @@ Public Class fclsSpecialEvent
                 ' For example, 8:00 AM with 15 minutes added gives 480 + 15 = 495, which is within
                 ' 1440 minutes in a day.
                 Dim intTotalMinutes As Integer = intHr * 60 + intMin + intDeltaSec
-                If intTotalMinutes > 1440 Then 'overlap the end of a day
+                If intTotalMinutes >= 1440 Then 'overlap the end of a day
                     MsgBox("The end time of the bells is beyond the time of the day. The bells cannot be set.")
                     blnEndTimebeyondTheDay = True
                     txtboxEndTime.Text = ""

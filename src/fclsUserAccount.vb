@@ -158,7 +158,7 @@ Public Class fclsUserAccount
             End If
         ElseIf Asc(e.KeyChar) = Keys.Enter Then
             btnSave.PerformClick()
-        ElseIf txtboxUsername.Text.Length >= 30 Then
+        ElseIf txtboxUsername.Text.Length >= 30 AndAlso e.KeyChar <> ControlChars.Back AndAlso txtboxUsername.SelectionLength = 0 Then
             Beep()
             e.Handled = True
             MsgBox("Maxmum length of username is " & 30 & ".")
@@ -178,7 +178,7 @@ Public Class fclsUserAccount
             End If
         ElseIf Asc(e.KeyChar) = Keys.Enter Then
             btnSave.PerformClick()
-        ElseIf txtboxPassword.Text.Length >= 30 Then
+        ElseIf txtboxPassword.Text.Length >= 30 AndAlso e.KeyChar <> ControlChars.Back AndAlso txtboxPassword.SelectionLength = 0 Then
             Beep()
             e.Handled = True
             MsgBox("Maxmum length of password is " & 30 & ".")
@@ -264,10 +264,6 @@ Public Class fclsUserAccount
                     Else
                         If Not String.IsNullOrEmpty(txtboxPassword.Text) Then
                             strPsswd = txtboxPassword.Text.Trim
-                            ' The password is lowercased before saving. ValidatePassword compares
-                            ' the two boxes before lowercasing, so "Abcd" and "abcd" do not match
-                            ' even though both would save as "abcd".
-                            strPsswd = strPsswd.ToLower
                         End If
                     End If
                 End If
@@ -296,7 +292,6 @@ Public Class fclsUserAccount
                     Else
                         ' Validation is OK
                         strPsswd = txtboxPassword.Text.Trim
-                        strPsswd = strPsswd.ToLower
                     End If
                 End If
             End If

@@ -159,8 +159,8 @@ Partial Public Class norbeRen
 
             If blnIsSuccess Then
                 If intCurrentAlarmState = ENT_ALARM_STATE.NEW_ALARM Then
-                    ' A new row gets its ID by looking up the saved name in the Alarm table.
-                    Dim rwAlarmKey As DataRow = objData.GetRowByFieldValue("Alarm", "Alarm_Name", strEntryName)
+                    ' A new row gets its ID by looking up the saved name and type in the Alarm table.
+                    Dim rwAlarmKey As DataRow = objData.GetAlarmRowByNameAndType(strEntryName, rdbtnBellAlarm.Checked)
                     rwAlarmDataRow.Item("ID") = rwAlarmKey.Item("ID")
                 End If
                 ' The bell controller is told only after the database save succeeds.
@@ -384,8 +384,8 @@ Partial Public Class norbeRen
 
                 Dim strSelectName As String = lstboxAlarmAndAllClearNames.SelectedItem.ToString
                 If Not String.IsNullOrEmpty(strSelectName) Then
-                    ' This lookup is by name only, while the delete passes the selected type.
-                    rwAlarmDataRow = objData.GetAlarmRowByName(strSelectName)
+                    ' The row is looked up by name and the selected type, which the delete passes too.
+                    rwAlarmDataRow = objData.GetAlarmRowByNameAndType(strSelectName, rdbtnBellAlarm.Checked)
                     If rwAlarmDataRow IsNot Nothing Then
                         objData.DeleteAnAlarm(CInt(rwAlarmDataRow("ID")), rdbtnBellAlarm.Checked)
                         RequestBellControllerToUpdate(ENT_FUNCTION.UPDATE_ALARM_CLEAR)

@@ -847,7 +847,7 @@ Partial Public Class norbeRen
 
                 btnCancelEditingDrill.Enabled = True
 
-                btnSaveDayDrill.Enabled = True
+                btnSaveDayDrill.Enabled = False
 
                 Exit Sub
 

@@ -438,6 +438,7 @@ Partial Public Class norbeRen
         If lstboxLog.Items.Count > 0 Then lstboxLog.Items.Clear()
 
         'Load file content into the listbox
+        Try
         Dim strLines() As String = System.IO.File.ReadAllLines(strLogFile)
         If strLines.Length > 0 Then
             For Each strLine As String In strLines
@@ -449,6 +450,9 @@ Partial Public Class norbeRen
         Else
             lstboxLog.Items.Add("The log file is empty.")
         End If
+        Catch ex As Exception
+            objMessage.DisplayAndLog("* OpenLogFile() Exception Error: " & ex.Message)
+        End Try
         Return blnFound
     End Function    'OpenLogFile
 

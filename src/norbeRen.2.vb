@@ -5,6 +5,8 @@ Partial Public Class norbeRen
     Inherits System.Windows.Forms.Form
 
     Private Shared strNewTemplateName As String = ""
+    ' Kept for the life of the program, so its mutex stays held while it runs.
+    Private Shared mtx As System.Threading.Mutex
 
     ''' <summary>
     ''' This handler runs only when the tab control's DrawMode is set to owner-draw. The selected
@@ -18,9 +20,12 @@ Partial Public Class norbeRen
         Dim r As RectangleF = tc.GetTabRect(e.Index)
         If tc.SelectedIndex = e.Index Then
             f = New Font(f, FontStyle.Bold)
+            b.Dispose()
             b = New SolidBrush(Color.Red)
         End If
         g.DrawString(tc.TabPages(e.Index).Text, f, b, r)
+        b.Dispose()
+        If f IsNot tc.Font Then f.Dispose()
 
     End Sub
 
@@ -149,18 +154,20 @@ Partial Public Class norbeRen
         ' The mutex is named after the product, so every copy of the program opens the same one.
         ' WaitOne with a zero timeout returns at once and is False when another process already
         ' holds it.
-        Dim mtx As New System.Threading.Mutex(False, Application.ProductName)
+        mtx = New System.Threading.Mutex(False, Application.ProductName)
         Dim blnAlreadyExists As Boolean = Not mtx.WaitOne(0, False)
         If blnAlreadyExists Then
+            mtx.Close()
             Application.ExitThread()
             TerminateBeforeOpen("An instance of the program is already running. This instance will exist.")
             Exit Sub
         End If
     End Sub
     Private Function AnInstanceAlreadyRunning() As Boolean
-        Dim mtx As New System.Threading.Mutex(False, Application.ProductName)
+        mtx = New System.Threading.Mutex(False, Application.ProductName)
         Dim blnAlreadyExists As Boolean = Not mtx.WaitOne(0, False)
         If blnAlreadyExists Then
+            mtx.Close()
             Application.ExitThread()
             Return True
         End If

@@ -577,6 +577,7 @@ Partial Public Class norbeRen
             ' ShowDialog blocks until the settings form closes, so the reload below sees whatever
             ' it left in the database.
             objSetupSystem.ShowDialog()
+            objSetupSystem.Dispose()
 
             ShowSystemSettings()
         Catch ex As Exception
@@ -675,6 +676,7 @@ Partial Public Class norbeRen
             'show popup window 
             Me.objfclsSetupSchoolTermsAndHolidays = New fclsSetupSchoolTermsAndHolidays
             Dim dlgResult As Integer = Me.objfclsSetupSchoolTermsAndHolidays.ShowDialog()
+            Me.objfclsSetupSchoolTermsAndHolidays.Dispose()
 
             If clsDataSource.TodaysTimetableIsChanged Then
                 ' Today's timetable is reloaded and the bell controller is asked to update only
@@ -720,7 +722,7 @@ Partial Public Class norbeRen
                         Me.blnCurrentYearIsDefined = True
                     Else
                         Me.btnTermRightArrow.Enabled = False
-                        Me.blnCurrentYearIsDefined = False
+                        Me.blnCurrentYearIsDefined = True
                     End If
                 End If
 

@@ -667,8 +667,8 @@ Partial Public Class norbeRen
         End If
 
         ' Text.Length is read before the pressed key is applied. Backspace is always let through,
-        ' so over-long text can still be shortened.
-        If objText.Text.Length > intTextMaxLength Then
+        ' so full text can still be shortened.
+        If objText.Text.Length >= intTextMaxLength Then
 
             ' validate key press and allow backspace key
             If e.KeyChar = ControlChars.Back Then

@@ -259,6 +259,7 @@ Partial Public Class norbeRen
         Dim blnNameExists As Boolean = False
 
         If strName.Equals("No School Bell Day") Then
+            blnNameExists = True
             GoTo LABEL_PROCESS_COMPLETE
         End If
 
@@ -435,7 +436,7 @@ LABEL_PROCESS_COMPLETE:
         End If
 
         If objDayBell.IsUpdated Then
-            ProcessAndSaveDayBell()
+            If Not ProcessAndSaveDayBell() Then Exit Sub
 
             objDayBell.ResetBlnIndicators()
             If objDayBell.RowList.Count < 300 Then

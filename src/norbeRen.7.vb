@@ -548,6 +548,7 @@ Partial Public Class norbeRen
             Dim result As Integer
 
             result = objDialogInputBox.ShowDialog()
+            objDialogInputBox.Dispose()
 
             If (result = DialogResult.OK) Then
 
@@ -618,10 +619,10 @@ Partial Public Class norbeRen
         Dim strNewName As String
         strNewName = cmboxTemplateName.Text
 
-        ' KeyPress runs before the key is applied, so Text is the value before this key. Backspace
-        ' still passes so the name can be shortened; other keys are swallowed and every second
-        ' rejection shows the message.
-        If strNewName.Length > 30 Then
+        ' KeyPress runs before the key is applied, so Text is the value before this key. At 30
+        ' characters Enter and Backspace still pass, so the name can be created or shortened; other
+        ' keys are swallowed and every second rejection shows the message.
+        If strNewName.Length >= 30 AndAlso e.KeyChar <> Chr(13) Then
 
             ' ASCII # 8 = backspace
             If Not e.KeyChar = Chr(8) Then
@@ -636,7 +637,7 @@ Partial Public Class norbeRen
                 End If
             End If
 
-            ' Returning here also blocks Enter, so an over-long name cannot be created.
+            ' Enter never reaches here, and the name cannot grow past 30.
             Exit Sub
 
         ElseIf strNewName.Length > 1 Then
@@ -857,6 +858,7 @@ Partial Public Class norbeRen
 
         Dim strText As Object
 
+        If e.RowIndex < 0 Then Exit Sub
         strText = Me.MyTemplateWeekDataGridView.CurrentRow.Cells(0).Value.ToString
 
         If e.ColumnIndex < 0 And e.RowIndex >= 0 Then
@@ -1039,9 +1041,9 @@ Partial Public Class norbeRen
 
         Dim strTemplateName As String = ""
 
-        ' Runs in any template mode; only a column-0 cell puts the day bell into edit mode under
-        ' that cell's text.
-        If MyTemplateDayAndTermDataGridView.CurrentCell.ColumnIndex = 0 Then
+        ' Only a column-0 cell of the template day list puts the day bell into edit mode under that
+        ' cell's text; in term mode the column holds week names.
+        If objTemplateDataState.CurrentType = TemplateType.Day AndAlso MyTemplateDayAndTermDataGridView.CurrentCell.ColumnIndex = 0 Then
             strTemplateName = MyTemplateDayAndTermDataGridView.CurrentCell.Value.ToString
             objDayBell.CurrentMode = CurrentViewMode.Edit
             objDayBell.CurrentName = strTemplateName

@@ -378,6 +378,9 @@ Partial Public Class norbeRen
             Case 2
                 Call ShowTemplateWeekGrid(objTemplateData.Name)  'this template name used as a flag only to refresh the week textbox and week data.
             Case 3
+                ' A week picked on the grid is undone by showing the term as it was saved, which
+                ' also brings back its removed weeks.
+                If objTemplateDataState.ChangedType = 3 Then Call ShowTemplateTermGrid(objTemplateData.Name)
                 If Not ltDeletedWeeks Is Nothing AndAlso ltDeletedWeeks.Count > 0 Then
                     Dim i, intWeekIndex As Integer
                     For i = 0 To ltDeletedWeeks.Count - 1
@@ -542,6 +545,7 @@ Partial Public Class norbeRen
     End Function
 
     Private Sub lstboxYearTemplateList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstboxYearTemplateList.Click
+        If lstboxYearTemplateList.SelectedItem Is Nothing Then Exit Sub
         objTemplateInYear.SelectedTemplateName = lstboxYearTemplateList.SelectedItem.ToString
         btnApplyYearTemplate.Enabled = True
         lblApplyTemplateMessage.Text = ""

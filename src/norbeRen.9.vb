@@ -407,6 +407,7 @@ Partial Class norbeRen
         ' chosen file is later compared against it.
         If Not IO.Directory.Exists(strAudioFileFolderPath) Then 'Should not happen if audio files have been installed correctly. So no notice sounds.
             objMessage.DisplayAndLog("btnSelectAudioFile_Click() Error: Audio file folder " & strAudioFileFolderPath & " was not found.")
+            openFileDialog1.Dispose()
             Exit Sub
         End If
         openFileDialog1.InitialDirectory = strAudioFileFolderPath
@@ -451,7 +452,10 @@ Partial Class norbeRen
                 If (myStream IsNot Nothing) Then
                     myStream.Close()
                 End If
+                openFileDialog1.Dispose()
             End Try
+        Else
+            openFileDialog1.Dispose()
         End If
     End Sub
 

@@ -74,11 +74,17 @@ Public Class DataSourceTests
             objDayKey.IsTemplateDay = True
             objDayKey.BellDayName = "Normal"
             Assert.Equal(strBells, objData.GetDayBellData(objDayKey).BellSettings)
+            Assert.False(objData.IsTheTemplateDayInUse("Normal"))
+            ' A day is in a week only where its whole ID stands: day 2 is not in "12".
+            SaveTemplate(objData, 1, "Late", strBells)
+            SaveTemplate(objData, 2, "Week C", "12_-1_-1_-1_-1_-1_-1_")
+            Assert.True(objData.FindTemplateInCompositeTemplate(1, "Normal"))
+            Assert.False(objData.FindTemplateInCompositeTemplate(1, "Late"))
 
             Dim objRenamed As TemplateData = objData.GetTemplateDataList(2)(0)
             objRenamed.Name = "Week B"
             Assert.True(objData.SaveTemplate(objRenamed))
-            Assert.Equal(New List(Of String) From {"Week B"}, objData.GetTemplateDataList(2).ConvertAll(Function(t) t.Name))
+            Assert.Equal(New List(Of String) From {"Week B", "Week C"}, objData.GetTemplateDataList(2).ConvertAll(Function(t) t.Name))
 
             Assert.True(objData.DeleteTemplate(3, objData.GetTemplateDataList(3)(0).ID))
             Assert.Empty(objData.GetTemplateDataList(3))
@@ -235,6 +241,29 @@ Public Class DataSourceTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The drill rules of a day: a period that covers or falls in another drill's, on either side
+    ''' of ten o'clock, is refused when added or edited; the last drill deleted leaves no text.
+    ''' </summary>
+    <Fact>
+    Public Sub AnOverlappingDrillIsRefusedAndTheLastDeletedLeavesNoText()
+        Using objRoot As New TestRoot
+            Dim objDay As New clsDayDrillInfo(1, Today, "|B^Fire@9:50 a.m.~All Clear@10:10 a.m.|B^Fire@1:00 p.m.~All Clear@1:15 p.m.|")
+
+            Assert.False(objDay.Update(4, New clsAlarmDrillPair("Fire", "9:40 a.m.", "All Clear", "10:20 a.m.")))
+            Assert.False(objDay.Update(4, New clsAlarmDrillPair("Fire", "10:00 a.m.", "All Clear", "10:20 a.m.")))
+            objDay.EditedDrillIndex = 1
+            Assert.False(objDay.Update(2, New clsAlarmDrillPair("Fire", "9:00 a.m.", "All Clear", "11:00 a.m.")))
+            Assert.Equal(3, objRoot.Messages.Count)
+            Assert.Equal(2, objDay.DayDrillList.Count)
+
+            Dim strBoth As String = objDay.DayDrillsInString
+            objDay.Delete(1)
+            objDay.Delete(0)
+            Assert.Equal("", objDay.DayDrillsInString)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ANewYearIsAddedToTheIndexAndItsDayTableInitialised()
         Using objRoot As New TestRoot
@@ -242,8 +271,12 @@ Public Class DataSourceTests
             Dim intYear As Integer = Today.Year + 2
             Assert.True(objData.AddNewYearInYearIndex(intYear))
             Assert.NotNull(objData.GetRowByFieldValue("YearIndex", "Year_No", intYear))
+            objRoot.Execute("UPDATE YearIndex SET Template_Name = 'Normal' WHERE Year_No = " & intYear)
 
             Assert.True(objData.InitialiseSpecificDay(intYear))
+
+            objData.RefreshDataSetTable("YearIndex")
+            Assert.Equal("", objData.GetRowByFieldValue("YearIndex", "Year_No", intYear)("Template_Name").ToString)
 
             Dim strTable As String = If(intYear Mod 2 = 1, "SpecificDayOdd", "SpecificDayEven")
             Assert.Equal(intYear, objData.GetRowByFieldValue(strTable, "Day_No", 1)("Year_No"))

@@ -31,12 +31,12 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Logs in to the system settings dialog with the first password of a new install, typed with
-    ''' capitals.
+    ''' Logs in to the system settings dialog with the first password of a new install, the name
+    ''' typed with capitals.
     ''' </summary>
     Private Sub LogInAsAdministrator(ByVal frmSettings As Form)
-        frmSettings.Controls.Find("txtboxUsername", True)(0).Text = "administrator"
-        frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "ChangeMe"
+        frmSettings.Controls.Find("txtboxUsername", True)(0).Text = "Administrator"
+        frmSettings.Controls.Find("txtboxPassword", True)(0).Text = "changeme"
         ClickButton(frmSettings, "btnLogin")
     End Sub
 
@@ -207,6 +207,14 @@ Public Class MainFormTests
             Dim objKey As New DayBellData
             objKey.BellDate = Today
             Assert.Equal("Assembly@" & Today.AddHours(23).ToString("h:mm tt") & "^6|", New clsDataSource().GetDayBellData(objKey).BellSettings)
+
+            ' A save that fails leaves the change to be saved again.
+            Dim strDayTable As String = If(Today.Year Mod 2 = 1, "SpecificDayOdd", "SpecificDayEven")
+            AddBell(frmMain, 1, "Home Time", Today.AddHours(23.5))
+            objRoot.Execute("ALTER TABLE " & strDayTable & " RENAME TO HeldDays")
+            ClickButton(frmMain, "btnDaySave")
+            objRoot.Execute("ALTER TABLE HeldDays RENAME TO " & strDayTable)
+            Assert.True(FindControl(Of Button)(frmMain, "btnDaySave").Enabled)
             frmMain.Close()
         End Using
     End Sub
@@ -445,6 +453,10 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' An audio file picked in the Musics folder is taken, and the audio alarm made with it under a
+    ''' bell alarm's name is saved, changed and deleted as its own.
+    ''' </summary>
     <Fact>
     Public Sub AnAudioFilePickedInTheMusicsFolderIsTaken()
         Using objRoot As New TestRoot(True)
@@ -461,7 +473,7 @@ Public Class MainFormTests
                                         ltControls.First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = "siren.mp3"
                                         ltControls.OfType(Of Button).First(Function(c) c.Text = "Open").PerformClick()
                                     End Sub
-            objRoot.OpenData()
+            Assert.True(objRoot.OpenData().SaveEmergencyAlarm("Evacuate", "5+2|#4", True))
             objRoot.Execute("UPDATE SystemInfo SET Alarm_Device_Type = 3")
             Dim frmMain As Form = StartLicensed(objRoot)
 
@@ -471,6 +483,21 @@ Public Class MainFormTests
             ClickButton(frmMain, "btnSelectAudioFile")
 
             Assert.Equal("siren.mp3", ControlText(frmMain, "txtboxSelectedAudioFile"))
+            ' Saved under a bell alarm's name, then changed and saved again, it stays its own alarm.
+            frmMain.Controls.Find("txtboxAlarmAndClearName", True)(0).Text = "Evacuate"
+            ClickButton(frmMain, "btnSaveAlarmSettings")
+            FindControl(Of NumericUpDown)(frmMain, "nudAlarmRepeatNo").Value = 4
+            ClickButton(frmMain, "btnSaveAlarmSettings")
+            Dim objData As New clsDataSource
+            Assert.Equal("siren.mp3|#4", objData.GetAlarmRowByNameAndType("Evacuate", False)("Alarm_Pattern"))
+            Assert.Equal("5+2|#4", objData.GetAlarmRowByNameAndType("Evacuate", True)("Alarm_Pattern"))
+            ' Deleted, it is the audio alarm of that name that goes.
+            objRoot.Answer = DialogResult.Yes
+            FindControl(Of ListBox)(frmMain, "lstboxAlarmAndAllClearNames").SelectedItem = "Evacuate"
+            ClickButton(frmMain, "btnDeleteAlarm")
+            objData = New clsDataSource
+            Assert.Null(objData.GetAlarmRowByNameAndType("Evacuate", False))
+            Assert.NotNull(objData.GetAlarmRowByNameAndType("Evacuate", True))
             frmMain.Close()
         End Using
     End Sub
@@ -531,8 +558,10 @@ Public Class MainFormTests
             CreateTemplate(frmMain, "rdbtnTerm", "Term A")
             ClickCell(frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0), 0, 0)
             FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
+            ClickButton(frmMain, "btnTemplateSave")
+            FindControl(Of ComboBox)(frmMain, "cmboxTemplateName").SelectedItem = "Term A"
             Dim grdTerm As DataGridView = frmMain.Controls.Find("MyTemplateDayAndTermDataGridView", True)(0)
-            ' A week removed from its row header's menu comes back on Cancel.
+            ' A saved week removed from its row header's menu comes back on Cancel.
             objRoot.DialogSteps(Sub(frmRemove) ClickButton(frmRemove, "btnRemoveRow"),
                                 Sub(frmInsert) ClickButton(frmInsert, "btnInsertRow"))
             ClickRowHeader(grdTerm, 0, MouseButtons.Right)
@@ -542,7 +571,7 @@ Public Class MainFormTests
             ClickRowHeader(grdTerm, 0, MouseButtons.Right)
             ClickButton(frmMain, "btnTemplateSave")
 
-            Assert.Equal(New List(Of String) From {"Row 1 is empty. Are you sure you want to leave the whole week blank?", "Template Settings has been saved in database."}, objRoot.Messages)
+            Assert.Equal(New List(Of String) From {"Template Settings has been saved in database.", "Row 1 is empty. Are you sure you want to leave the whole week blank?", "Template Settings has been saved in database."}, objRoot.Messages)
             Assert.Equal("-1_" & intWeekID & "_", objData.GetTemplateDataList(3).Find(Function(t) t.Name = "Term A").Settings)
             frmMain.Close()
         End Using
@@ -565,6 +594,11 @@ Public Class MainFormTests
             FindControl(Of RadioButton)(frmMain, "rdbtnTerm").Checked = True
             cmbName.SelectedItem = "Term T"
             ' A term of one week shows it, then a blank row.
+            Assert.Equal(New Object() {"Week A", ""}, grdTerm.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).ToArray())
+            ' A week picked, then cancelled, is gone.
+            ClickCell(grdTerm, 0, 1)
+            FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
+            ClickButton(frmMain, "btnTemplateChangeCancel")
             Assert.Equal(New Object() {"Week A", ""}, grdTerm.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).ToArray())
             ClickCell(grdTerm, 0, 1)
             FindControl(Of ComboBox)(frmMain, "cmboxWeekListOnTermGrid").SelectedItem = "Week A"
@@ -806,6 +840,83 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Saves that fail are reported, and saved again each term and every-year holiday is written
+    ''' once.
+    ''' </summary>
+    <Fact>
+    Public Sub TermsAndHolidaysSavedAgainAfterAFailedSaveAreWrittenOnce()
+        Using objRoot As New TestRoot(True)
+            Dim dtStart As New Date(Today.Year + 1, 2, 1)
+            objRoot.Answer = DialogResult.Yes
+            objRoot.DialogSteps(Sub(frmSchool) FindControl(Of RadioButton)(frmSchool, "rdbtnNextSchoolYear").PerformClick(),
+                                Sub(frmSchool)
+                                    FindControl(Of ComboBox)(frmSchool, "cmboxTermNumberList").SelectedIndex = 2
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermStartDate").Value = dtStart.AddDays(60)
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtPickerTermEndDate").Value = dtStart.AddDays(90)
+                                    ClickButton(frmSchool, "btnSetOneTerm")
+                                    FindControl(Of RadioButton)(frmSchool, "rdbtnHolidayEveryYear").PerformClick()
+                                End Sub,
+                                Sub(frmSchool)
+                                    frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Boxing Day"
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtpckrHolidayDate").Value = New Date(9000, 12, 26)
+                                    ClickButton(frmSchool, "btnSetOneHoliday")
+                                    objRoot.Execute("ALTER TABLE YearTerms RENAME TO HeldTerms")
+                                    objRoot.Execute("ALTER TABLE InSemesterHoliday RENAME TO HeldHolidays")
+                                    ClickButton(frmSchool, "btnSaveTerms")
+                                    ClickButton(frmSchool, "btnSaveHolidays")
+                                    objRoot.Execute("ALTER TABLE HeldTerms RENAME TO YearTerms")
+                                    objRoot.Execute("ALTER TABLE HeldHolidays RENAME TO InSemesterHoliday")
+                                    ClickButton(frmSchool, "btnSaveTerms")
+                                End Sub)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            SaveTerm1(dtStart)
+            Assert.True(New clsDataSource().SaveHolidays(New List(Of HolidayInfo) From {New HolidayInfo(-1, "Christmas", New Date(9000, 12, 25), 1)}))
+
+            ' The holidays are saved again on closing.
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Assert.Contains("Error: Saving term settings failed.", objRoot.Messages)
+            Assert.Contains("Saving holiday failed.", objRoot.Messages)
+            Dim objData As New clsDataSource
+            Assert.Equal(New Integer() {1, 2}, objData.GetTermInfoList(dtStart.Year).Select(Function(t) t.TermNo).ToArray())
+            Assert.Equal(New String() {"Christmas", "Boxing Day"}, objData.GetHolidayOfSortedDatesList(9000).Select(Function(h) h.Name).ToArray())
+            frmMain.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A holiday on an every-year holiday's date is set only if the user says so, and one left
+    ''' unsaved is asked about once of each kind on closing.
+    ''' </summary>
+    <Fact>
+    Public Sub AHolidayOnAnEveryYearDateIsRefusedOnNoAndAnUnsavedOneIsAskedAboutOnClosing()
+        Using objRoot As New TestRoot(True)
+            Dim intHolidaysSet As Integer = 0
+            objRoot.Answer = DialogResult.No
+            objRoot.DialogSteps(Sub(frmSchool) FindControl(Of RadioButton)(frmSchool, "rdbtnHolidayNextYear").PerformClick(),
+                                Sub(frmSchool)
+                                    frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Show Day"
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtpckrHolidayDate").Value = New Date(Today.Year + 1, 3, 1)
+                                    ClickButton(frmSchool, "btnSetOneHoliday")
+                                    frmSchool.Controls.Find("txtboxHolidayName", True)(0).Text = "Show Day"
+                                    FindControl(Of DateTimePicker)(frmSchool, "dtpckrHolidayDate").Value = New Date(Today.Year + 1, 3, 2)
+                                    ClickButton(frmSchool, "btnSetOneHoliday")
+                                    intHolidaysSet = FindControl(Of DataGridView)(frmSchool, "dgvHolidayGridData").RowCount
+                                End Sub)
+            Dim frmMain As Form = StartLicensed(objRoot)
+            Assert.True(New clsDataSource().SaveHolidays(New List(Of HolidayInfo) From {New HolidayInfo(-1, "Founders Day", New Date(9000, 3, 1), 1)}))
+
+            ClickOnTab(frmMain, "tbSettings", "btnManageSchoolSettings")
+
+            Assert.Equal(New List(Of String) From {"A holiday named Founders Day already exits on the same date in every year. Are you sure you want to save it anyway?",
+                                                   "Would you like to save holiday change?", "Would you like to save holidays?"}, objRoot.Messages)
+            Assert.Equal(1, intHolidaysSet)
+            Assert.Null(New clsDataSource().GetHolidayOfSortedDatesList(Today.Year + 1))
+            frmMain.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EveryYearHolidaysDeletedThenRestoredAreSavedAsEveryYear()
         Using objRoot As New TestRoot(True)
@@ -860,6 +971,10 @@ Public Class MainFormTests
 
             Dim lstTemplates As ListBox = frmMain.Controls.Find("lstboxYearTemplateList", True)(0)
             Assert.Equal(New Object() {"Normal", "No School Bell Day"}, lstTemplates.Items.Cast(Of Object)().ToArray())
+            ' A click on the list with nothing chosen does nothing.
+            lstTemplates.ClearSelected()
+            RaiseControlEvent(lstTemplates, "OnClick", EventArgs.Empty)
+            Assert.False(FindControl(Of Button)(frmMain, "btnApplyYearTemplate").Enabled)
             frmMain.Close()
         End Using
     End Sub
@@ -883,6 +998,13 @@ Public Class MainFormTests
             Assert.Equal("empty.log", FindControl(Of ComboBox)(frmMain, "cmboxLogFileList").Items(0))
             FindControl(Of ComboBox)(frmMain, "cmboxLogFileList").SelectedIndex = 0
             Assert.Equal(New Object() {"The log file is empty."}, lstLog.Items.Cast(Of Object)().ToArray())
+            ' A log file gone since the list was made is reported.
+            IO.File.WriteAllText(IO.Path.Combine(strAlarmLogs, "gone.log"), "")
+            FindControl(Of RadioButton)(frmMain, "rdbtnAlarmLog").PerformClick()
+            IO.File.Delete(IO.Path.Combine(strAlarmLogs, "gone.log"))
+            Dim cmbLogs As ComboBox = FindControl(Of ComboBox)(frmMain, "cmboxLogFileList")
+            cmbLogs.SelectedIndex = cmbLogs.Items.IndexOf("gone.log")
+            Assert.Contains(objRoot.Messages, Function(strText) strText.StartsWith("* OpenLogFile() Exception Error: "))
             frmMain.Close()
         End Using
     End Sub
@@ -925,6 +1047,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub TheAdministratorCreatesAUserAccountInTheSystemSettings()
         Using objRoot As New TestRoot(True)
+            Dim blnOwnAccountRemovable As Boolean = True
             objRoot.DialogSteps(AddressOf LogInAsAdministrator,
                                 Sub(frmSettings) ClickButton(frmSettings, "btnCreateAccount"),
                                 Sub(frmAccount)
@@ -933,15 +1056,23 @@ Public Class MainFormTests
                                     frmAccount.Controls.Find("txtboxPassword", True)(0).Text = "Bell1"
                                     frmAccount.Controls.Find("txtboxRetypedPassword", True)(0).Text = "Bell1"
                                     ClickButton(frmAccount, "btnSave")
+                                End Sub,
+                                Sub(frmSettings)
+                                    ' The account logged in with cannot be removed, whatever the case its name was typed in.
+                                    Dim lstUsers As ListBox = FindControl(Of ListBox)(frmSettings, "lstboxUsers")
+                                    lstUsers.SelectedItem = "** administrator"
+                                    RaiseControlEvent(lstUsers, "OnClick", EventArgs.Empty)
+                                    blnOwnAccountRemovable = FindControl(Of Button)(frmSettings, "btnRemoveAccount").Enabled
                                 End Sub)
             Dim frmMain As Form = StartLicensed(objRoot)
 
             ClickOnTab(frmMain, "tbSettings", "btnManageSystemSettings")
 
+            Assert.False(blnOwnAccountRemovable)
             Assert.Contains("User account for office was saved.", objRoot.Messages)
             Dim objUser As User = New clsDataSource().GetUserList().Find(Function(u) u.Username = "office")
             Assert.Equal(2, objUser.UserType)
-            Assert.Equal("bell1", objUser.Password)
+            Assert.Equal("Bell1", objUser.Password)
             frmMain.Close()
         End Using
     End Sub
@@ -962,9 +1093,11 @@ Public Class MainFormTests
     End Function
 
     <Fact>
-    Public Sub APasswordTypedWithCapitalsLogsInAtStart()
+    Public Sub APasswordWithCapitalsLogsInAtStartTypedAsItWasSet()
         Using objRoot As New TestRoot(True)
-            Dim frmMain As Form = StartWithLogin(objRoot, "ChangeMe")
+            objRoot.OpenData()
+            objRoot.Execute("UPDATE UserAccount SET Pass_word = 'Bell2027' WHERE User_Name = 'administrator'")
+            Dim frmMain As Form = StartWithLogin(objRoot, "Bell2027")
 
             Assert.Empty(objRoot.Messages)
             Assert.False(frmMain.IsDisposed)

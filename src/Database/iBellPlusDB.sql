@@ -2,6 +2,8 @@
 -- opened for the first time while still empty. Yes/No columns are BOOLEAN and dates DATETIME, so
 -- they read back as Boolean and Date. The saved queries the code runs as "EXECUTE spName" are kept
 -- in SavedQueries; ?1, ?2 ... are the caller's parameters in the order it adds them.
+-- spUpdateTemplateInfoInYearIndex is given the row's ID by the Year tab and the year by
+-- InitialiseSpecificDay, so it matches either.
 
 CREATE TABLE YearIndex (ID INTEGER PRIMARY KEY AUTOINCREMENT, Year_No INT UNIQUE, Defined_Terms TEXT,
     Templated_Terms TEXT, Template_Name TEXT, Template_Type INT, Update_Date DATETIME);
@@ -42,7 +44,7 @@ INSERT INTO SavedQueries (Name, SQL) VALUES
 ('spUpdateDefinedTermsInYearIndex', 'UPDATE YearIndex SET Defined_Terms = ?2, Update_Date = ?3 WHERE ID = ?1'),
 ('spUpdateDefinedAndTemplatedTermsInYearIndex', 'UPDATE YearIndex SET Defined_Terms = ?2, Templated_Terms = ?3, Update_Date = ?4 WHERE ID = ?1'),
 ('spUpdateTemplatedTermsInYearIndex', 'UPDATE YearIndex SET Templated_Terms = ?2, Update_Date = ?3 WHERE Year_No = ?1'),
-('spUpdateTemplateInfoInYearIndex', 'UPDATE YearIndex SET Templated_Terms = ?2, Template_Name = ?3, Template_Type = ?4, Update_Date = ?5 WHERE ID = ?1'),
+('spUpdateTemplateInfoInYearIndex', 'UPDATE YearIndex SET Templated_Terms = ?2, Template_Name = ?3, Template_Type = ?4, Update_Date = ?5 WHERE ID = ?1 OR Year_No = ?1'),
 ('spResetOddYearTermValidities', 'UPDATE YearTerms SET Validity = ?1 WHERE Year_No % 2 = 1'),
 ('spResetEvenYearTermValidities', 'UPDATE YearTerms SET Validity = ?1 WHERE Year_No % 2 = 0'),
 ('spAddOneHoliday', 'INSERT INTO InSemesterHoliday (Holiday_Year, Holiday_Name, Holiday_Date, Update_Date) VALUES (?1, ?2, ?3, ?4)'),
