@@ -2213,19 +2213,24 @@ Public Class clsDataSource
                     intCurrentDate = intStartOrdinalDate
 
                     For intCounter = 0 To strWeekIDStrings.Length - 2
-                        rowDataRow = GetTempleteRow("TemplateWeek", "ID", strWeekIDStrings(intCounter))
-                        If rowDataRow Is Nothing Then
-                            blnOK = False
-                            objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of TemplateWeek ID " & _
-                                strWeekIDStrings(intCounter) & " in TemplateTerm was not found.")
-                            Return blnOK
-                        ElseIf String.IsNullOrEmpty(rowDataRow.Item("Day_IDs")) Then
-                            blnOK = False
-                            objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of TemplateWeek ID " & _
-                                strWeekIDStrings(intCounter) & " in TemplateTerm was not found.")
-                            Return blnOK
+                        ' A blank week (-1) has no template week, so its days ring no bells.
+                        If strWeekIDStrings(intCounter) = "-1" Then
+                            strDayIDStrings = Split("-1_-1_-1_-1_-1_-1_-1_", "_")
+                        Else
+                            rowDataRow = GetTempleteRow("TemplateWeek", "ID", strWeekIDStrings(intCounter))
+                            If rowDataRow Is Nothing Then
+                                blnOK = False
+                                objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of TemplateWeek ID " & _
+                                    strWeekIDStrings(intCounter) & " in TemplateTerm was not found.")
+                                Return blnOK
+                            ElseIf String.IsNullOrEmpty(rowDataRow.Item("Day_IDs")) Then
+                                blnOK = False
+                                objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of TemplateWeek ID " & _
+                                    strWeekIDStrings(intCounter) & " in TemplateTerm was not found.")
+                                Return blnOK
+                            End If
+                            strDayIDStrings = Split(rowDataRow.Item("Day_IDs"), "_")
                         End If
-                        strDayIDStrings = Split(rowDataRow.Item("Day_IDs"), "_")
                         ltTempDayBellList = New List(Of String)
 
                         For intDayCount = intIndex To 6

@@ -99,7 +99,7 @@ Public Class DataSourceTests
             Dim dtStart As Date = NextYearMonday()
             DefineTerm(objData, dtStart)
             Dim intDayID As Integer = SaveTemplate(objData, 1, "Normal", strBells)
-            SaveTemplate(objData, 2, "Week A", "-1_" & intDayID & "_" & intDayID & "_" & intDayID & "_" & intDayID & "_-1_-1_")
+            Dim intWeekID As Integer = SaveTemplate(objData, 2, "Week A", "-1_" & intDayID & "_" & intDayID & "_" & intDayID & "_" & intDayID & "_-1_-1_")
 
             Assert.True(objData.ApplyTempleteInTerm("Normal", 1, dtStart.Year, 1))
             Assert.Equal(intDayID, ReadDay(objData, dtStart).BellRecordID)
@@ -120,6 +120,12 @@ Public Class DataSourceTests
             Assert.Equal(intDayID, ReadDay(objData, dtStart.AddDays(8)).BellRecordID)
             objData.RefreshDataSetTable("YearIndex")
             Assert.Equal("Week A", objData.GetRowByFieldValue("YearIndex", "Year_No", dtStart.Year)("Template_Name"))
+
+            ' A term template's blank week leaves its days without bells.
+            SaveTemplate(objData, 3, "Term A", "-1_" & intWeekID & "_")
+            Assert.True(objData.ApplyTempleteInTerm("Term A", 3, dtStart.Year, 1))
+            Assert.Equal(-1, ReadDay(objData, dtStart.AddDays(1)).BellRecordID)
+            Assert.Equal(intDayID, ReadDay(objData, dtStart.AddDays(8)).BellRecordID)
             Assert.Empty(objRoot.Messages)
         End Using
     End Sub
