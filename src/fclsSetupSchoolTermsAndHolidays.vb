@@ -758,7 +758,6 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
           Dim intIndexNo As Integer
           Dim intDay As Integer = dtpckrHolidayDate.Value.Day
           Dim intMonth As Integer = dtpckrHolidayDate.Value.Month
-          Dim strNameDate As String = intDay & "/" & intMonth
           ' Year 9000 is the key under which every-year holidays are stored.
           dtYearlyCheck = New Date(9000, intMonth, intDay)
           For intIndexNo = 0 To ltHolidayEveryYear.Count - 1

@@ -439,17 +439,17 @@ Partial Public Class norbeRen
 
         'Load file content into the listbox
         Try
-        Dim strLines() As String = System.IO.File.ReadAllLines(strLogFile)
-        If strLines.Length > 0 Then
-            For Each strLine As String In strLines
-                lstboxLog.Items.Add(strLine)
-            Next
-            ' Log lines can be wider than the box, so horizontal scrolling is switched on once
-            ' lines are present.
-            lstboxLog.HorizontalScrollbar = True
-        Else
-            lstboxLog.Items.Add("The log file is empty.")
-        End If
+            Dim strLines() As String = System.IO.File.ReadAllLines(strLogFile)
+            If strLines.Length > 0 Then
+                For Each strLine As String In strLines
+                    lstboxLog.Items.Add(strLine)
+                Next
+                ' Log lines can be wider than the box, so horizontal scrolling is switched on once
+                ' lines are present.
+                lstboxLog.HorizontalScrollbar = True
+            Else
+                lstboxLog.Items.Add("The log file is empty.")
+            End If
         Catch ex As Exception
             objMessage.DisplayAndLog("* OpenLogFile() Exception Error: " & ex.Message)
         End Try

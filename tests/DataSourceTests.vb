@@ -263,7 +263,8 @@ Public Class DataSourceTests
             Assert.Equal(3, objRoot.Messages.Count)
             Assert.Equal(2, objDay.DayDrillList.Count)
 
-            Dim strBoth As String = objDay.DayDrillsInString
+            ' The text is read while both drills stand, as a save reads it.
+            Assert.Contains("9:50 a.m.", objDay.DayDrillsInString)
             objDay.Delete(1)
             objDay.Delete(0)
             Assert.Equal("", objDay.DayDrillsInString)
