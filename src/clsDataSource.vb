@@ -213,7 +213,7 @@ Public Class clsDataSource
         ltTableNameIndex.Add(New TextNumber("Alarm", -1))
         ltTableNameIndex.Add(New TextNumber("AlarmDrills", -1))
         Dim strSQL As String
-        Dim adMyCommand As OleDbDataAdapter
+        Dim objAdapter As OleDbDataAdapter
         Dim intCounter As Integer
         Dim strDataTableName As String = ""
 
@@ -224,8 +224,8 @@ Public Class clsDataSource
                 strDataTableName = ltTableNameIndex(intCounter).Text.ToString
 
                 strSQL = "SELECT * FROM " & strDataTableName & ";"
-                adMyCommand = New OleDbDataAdapter(strSQL, dbConnection)
-                adMyCommand.Fill(dsDataSet, strDataTableName)
+                objAdapter = New OleDbDataAdapter(strSQL, dbConnection)
+                objAdapter.Fill(dsDataSet, strDataTableName)
 
                 ltTableNameIndex(intCounter).Number = intCounter
             Next
@@ -376,14 +376,14 @@ Public Class clsDataSource
         ' Extract name from Template Day datatable.
         Dim blnFindResult As Boolean = False
         Dim intID As Integer
-        Dim dtTemplateDayDocBase As New DataTable
-        dtTemplateDayDocBase = GetDataTable("TemplateDay")
-        If dtTemplateDayDocBase Is Nothing Then
+        Dim dtTemplateDayTable As DataTable
+        dtTemplateDayTable = GetDataTable("TemplateDay")
+        If dtTemplateDayTable Is Nothing Then
             objMessage.DisplayAndLog("IsTheTemplateDayInUse() Error: Template Day table was not found in DataSet.")
             Return blnTemplateDayInUse
         End If
 
-        For Each drowDayRow As DataRow In dtTemplateDayDocBase.Rows
+        For Each drowDayRow As DataRow In dtTemplateDayTable.Rows
             If drowDayRow.Item("Name") = strName Then
                 intID = drowDayRow.Item("ID")
                 blnFindResult = True
@@ -1090,7 +1090,6 @@ Public Class clsDataSource
     Public Function GetDbTableColumnList(ByVal strTableName As String, ByVal strColumnName As String) As List(Of Object)
         Dim ltList As New List(Of Object)
         Dim strValue As String = ""
-        Dim blnNotFound As Boolean = True
         Dim blnFindColumn As Boolean = False
         Dim intTableCount As Integer, intColumnCount As Integer, intRowCount As Integer
 
@@ -2371,7 +2370,6 @@ Public Class clsDataSource
         Dim strTableName As String = "", strElementName As String = ""
         Dim strTemplateTableName As String = ""
         Dim dtTable As New DataTable
-        Dim intTemplateDayCounter As Integer = 0
 
         If intType = 1 Then
             blnFindResult = True
@@ -2581,11 +2579,8 @@ Public Class clsDataSource
     Public Function ApplyTempleteInYear(ByVal objTemplateInYear As TemplateInYear) As Boolean
         Dim blnOK As Boolean = False, intYear As Integer = -1
         Dim strDefinedTermNos() As String
-        Dim strDayBellSetting(7) As String
         Dim intTermCount As Integer
-        Dim objSpecificDayData As SpecificDayData
         Dim blnFindResult As Boolean = False
-        Dim blnFindTermInfo As Boolean = False
 
         Try
 
@@ -3373,7 +3368,7 @@ Public Class clsDataSource
         End Set
     End Property
     Public Function NewDataRow(ByVal strTable As String) As DataRow
-        Dim dtDataTable As New DataTable
+        Dim dtDataTable As DataTable
 
         dtDataTable = dsDataSet.Tables(strTable)
         If dtDataTable Is Nothing Then
@@ -3745,30 +3740,30 @@ Public Class clsDataSource
 
             Dim dtDrillDate As Date, intCount As Integer
             Dim intThisYear As Integer, intNextYear As Integer
-            Dim rowDedRow As DataRow
+            Dim rwDrillRow As DataRow
 
             intThisYear = Today.Year
             intNextYear = intThisYear + 1
             intCount = 0
-            For Each rowDedRow In dtDataTable.Rows
-                If Not IsDBNull(rowDedRow.Item("Drill_Date")) Then
-                    dtDrillDate = rowDedRow.Item("Drill_Date")
+            For Each rwDrillRow In dtDataTable.Rows
+                If Not IsDBNull(rwDrillRow.Item("Drill_Date")) Then
+                    dtDrillDate = rwDrillRow.Item("Drill_Date")
                     If dtDrillDate.Year = intThisYear Or dtDrillDate.Year = intNextYear Then
 
                         ' Set bell or alarm drill
-                        If rowDedRow.Item("IsBell_Alarm") = blnMode Then
+                        If rwDrillRow.Item("IsBell_Alarm") = blnMode Then
 
-                            ltDrillList.Add(rowDedRow)
+                            ltDrillList.Add(rwDrillRow)
                         End If
                     ElseIf dtDrillDate.Year < intThisYear Then
-                        rowDedRow.Delete()
+                        rwDrillRow.Delete()
 
                         intCount += 1
                     End If
                 Else
 
                     MsgBox("GetDrillRowList() Error: the date of the alarm drill row with ID " & _
-                        rowDedRow.Item("Drill_Date") & " in the data table of " & _
+                        rwDrillRow.Item("Drill_Date") & " in the data table of " & _
                         "AlarmDrills" & " is null.")
                 End If
             Next

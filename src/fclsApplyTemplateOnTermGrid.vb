@@ -64,8 +64,6 @@ Public Class fclsApplyTemplateOnTermGrid
     End Sub
 
     Private Sub btnApply_Click(sender As System.Object, e As System.EventArgs) Handles btnApply.Click
-        Dim bln1 As Boolean = False
-
         If blnIsTerm Then
 
             ' In term mode the range dates are passed as Nothing, so the year and term alone

@@ -229,7 +229,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   ''' </summary>
   Private Function GetHolidayGridInSortedDatesList(ByVal intYear As Integer) As List(Of HolidayGridData)
     GetHolidayGridInSortedDatesList = Nothing
-    Dim ltHolidayInfoList_temp As New List(Of HolidayInfo)
+    Dim ltHolidayInfoList_temp As List(Of HolidayInfo)
     ltHolidayInfoList_temp = objData.GetHolidayOfSortedDatesList(intYear)
     ' Only the year on screen replaces ltHolidayInfoList. Look-ups for other years, such as the
     ' every-year check and the duplicate removal, leave it untouched.
@@ -648,9 +648,6 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     End If
     dgvHolidayGridData.ClearSelection()
     btnUndoOneHolidayChange.Focus()
-
-    Dim strHolidayNameDate As String = "" 'initialise NameDate string for ltHolidayIndividualYear
-    Dim blnAdded As Boolean = False
 
     ' State 2 is set when an existing row is clicked for editing and is kept here, so the change
     ' replaces that row. Any other state starts a new add with State 1.
@@ -1192,7 +1189,6 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     End If
 
     If e.ColumnIndex = 0 And e.RowIndex >= 0 Then 'a valid row
-      Dim blnChangeKept As Boolean = False
       If btnSetOneTerm.Enabled Then
         If MessageBox.Show("Would you like to keep the change to Term " & objTermUnderChange.UnderChangeTermNo & " ?", "Confirm keeping term changes", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
           If Not SetOneTermChange() Then

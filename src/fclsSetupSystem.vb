@@ -328,11 +328,11 @@ Public Class fclsSetupSystem
     '
     '*************************************************************************************************
     Private Sub txtboxUsername_TextChanged(sender As Object, e As EventArgs) Handles txtboxUserName.TextChanged
-        Dim String_txtboxUserName As String
+        Dim strUsername As String
 
-        String_txtboxUserName = txtboxUserName.Text
+        strUsername = txtboxUserName.Text
 
-        If String_txtboxUserName = "" Or String_txtboxUserName.Length < 2 Then
+        If strUsername = "" Or strUsername.Length < 2 Then
             btnLogin.Enabled = False
         Else
             btnLogin.Enabled = True

@@ -277,7 +277,6 @@ Public Class fclsSpecialEvent
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim objBellData As New iBell_Plus_Lib.SpecialBellData
-        Dim blnBreakSuccessful As Boolean = False
         Dim blnSuccessfulRun As Boolean = False
         Dim intSec As Integer
         Dim dblMaxSec As Double

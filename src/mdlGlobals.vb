@@ -1,9 +1,6 @@
 Option Explicit On
 Option Strict On
 
-Imports iBell_Plus_Lib.mdl_CommonGlobals
-Imports iBell_Plus_Lib.mdl_DatabaseConstants
-Imports iBell_Plus_Lib.BellOperator
 
 ''' <summary>
 ''' Names in this module must match the database tables, columns and stored procedures they refer

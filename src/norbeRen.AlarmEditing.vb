@@ -3,8 +3,6 @@
 Imports System.IO
 Imports System.Media
 
-Imports iBell_Plus_Lib.clsNetSock.enuProtocol
-Imports iBell_Plus_Lib.modFunc
 Imports iBell_Plus_Lib.modConst
 
 #End Region
@@ -480,7 +478,6 @@ Partial Public Class norbeRen
                 Next
 
                 lstAllDates.Sort()
-                Dim lstSortedDates As Object = lstAllDates
 
                 For i As Integer = 0 To lstAllDates.Count - 1
                     For j As Integer = 0 To ltDrillRows.Count - 1

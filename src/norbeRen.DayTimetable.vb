@@ -46,14 +46,14 @@ Partial Public Class norbeRen
             strBellData = Split(str(i), "@", , CompareMethod.Binary)
 
             If Not String.IsNullOrEmpty(strBellData(0)) Then
-                o.Name = DirectCast(strBellData(0), String)
+                o.Name = strBellData(0)
 
                 ' Names starting with "#" carry a number before the first "-". For "#3-Assembly",
                 ' x(0) is "#3" and intNO is 3, so SpecialBellID becomes at least 4. CInt throws if
                 ' the text between "#" and "-" is not a number.
                 If CStr(strBellData(0)(0)) = "#" Then
-                    x = Split(DirectCast(strBellData(0), String), "-", , CompareMethod.Binary)
-                    strNewBellString = DirectCast(x(0), String).Substring(1)
+                    x = Split(strBellData(0), "-", , CompareMethod.Binary)
+                    strNewBellString = x(0).Substring(1)
                     intNO = CInt(strNewBellString)
 
                     If objDayBell.SpecialBellID <= intNO Then
@@ -65,8 +65,8 @@ Partial Public Class norbeRen
 
                 x = Split(strBellData(1), "^", , CompareMethod.Binary)
 
-                o.Start = DirectCast(x(0), String)
-                o.Duration = DirectCast(x(1), String)
+                o.Start = x(0)
+                o.Duration = x(1)
 
                 o.Confirm = " "
 
@@ -310,7 +310,7 @@ LABEL_PROCESS_COMPLETE:
     End Function
 
     Private Function CheckAndProcessDayBell() As Boolean
-        Dim booSaved As Boolean = False
+        Dim blnSaved As Boolean = False
         Dim str As String = ""
 
         If objDayBell.CurrentMode = 0 Then
@@ -343,29 +343,29 @@ LABEL_PROCESS_COMPLETE:
                         MsgBox("Changes have been discarded.")
                         objDayBell.IsUpdated = False
 
-                        booSaved = True
+                        blnSaved = True
                     End If
                 Else
-                    booSaved = True
+                    blnSaved = True
                 End If
             Else
                 MsgBox("Changes have been discarded.")
                 objDayBell.IsUpdated = False
 
-                booSaved = True
+                blnSaved = True
             End If
         Else
-            booSaved = True
+            blnSaved = True
         End If
 
         ' Save and Cancel are turned off only when nothing is left pending. After a False return
         ' they stay as they were.
-        If booSaved Then
+        If blnSaved Then
             Me.btnDaySave.Enabled = False
             Me.btnDayCancel.Enabled = False
         End If
 
-        Return booSaved
+        Return blnSaved
     End Function
 
     Private Sub btnThisMonth_Click(sender As System.Object, e As System.EventArgs) Handles btnThisMonth.Click
@@ -451,7 +451,7 @@ LABEL_PROCESS_COMPLETE:
     End Sub
 
     Private Function ProcessAndSaveDayBell() As Boolean
-        Dim booSaved As Boolean = False
+        Dim blnSaved As Boolean = False
 
         If Not objDayBell.IsUpdated Then
             Return True
@@ -486,7 +486,7 @@ LABEL_PROCESS_COMPLETE:
 
                 If objData.UpdateSpecificDay(o1) Then
                     objDayBell.IsUpdated = False
-                    booSaved = True
+                    blnSaved = True
                 End If
             End If
         Else
@@ -497,7 +497,7 @@ LABEL_PROCESS_COMPLETE:
             If objDayBell.DayData.IsTemplateDay Then
                 objTemplateData.Settings = objDayBell.DayData.BellSettings
                 If objData.SaveTemplate(objTemplateData) Then
-                    booSaved = True
+                    blnSaved = True
 
                     SetupTemplateDataList(1)
                     ' A new template now has its row, which the next save updates.
@@ -543,19 +543,19 @@ LABEL_PROCESS_COMPLETE:
 
                     btnDaySave.Enabled = False
 
-                    booSaved = True
+                    blnSaved = True
                 End If
             End If
         End If
 
-        Return booSaved
+        Return blnSaved
     End Function
 
     Private Function SetupBellSettings() As Boolean
         Dim i As Integer
         Dim intMax As Integer = 0
         Dim strBellName, strBellStart, strBellDuration As String
-        Dim booProcessed As Boolean = False
+        Dim blnProcessed As Boolean = False
 
         Dim strBellSetting As String = ""
 
@@ -580,10 +580,10 @@ LABEL_PROCESS_COMPLETE:
             Next
 
             objDayBell.DayData.BellSettings = strBellSetting
-            booProcessed = True
+            blnProcessed = True
         End If
 
-        Return booProcessed
+        Return blnProcessed
     End Function
 
     Private Sub btnDayUndo_Click(sender As System.Object, e As System.EventArgs) Handles btnDayUndo.Click
@@ -664,7 +664,7 @@ LABEL_PROCESS_COMPLETE:
         Dim intMax As Integer
         Dim intRow As Integer
 
-        Dim booDeleted As Boolean = False
+        Dim blnDeleted As Boolean = False
 
         btnDayDelete.Enabled = False
 
@@ -725,11 +725,11 @@ LABEL_PROCESS_COMPLETE:
                     End If
                 End If
 
-                booDeleted = True
+                blnDeleted = True
             End If
         End If
 
-        If booDeleted Then
+        If blnDeleted Then
             btnDayUndo.Enabled = True
             objDayBell.IsDeleted = True
 
@@ -781,23 +781,23 @@ LABEL_PROCESS_COMPLETE:
         End If
 
         Dim i, j As Integer
-        Dim booAssigned As Boolean
+        Dim blnAssigned As Boolean
 
         Dim lt As New List(Of IndexObjectBackup)
 
         lt.Add(objDayBell.DeletedRows(0))
 
         For i = 1 To objDayBell.DeletedRows.Count - 1
-            booAssigned = False
+            blnAssigned = False
             For j = 0 To lt.Count - 1
                 If objDayBell.DeletedRows(i).Index < lt(j).Index Then
                     lt.Insert(j, objDayBell.DeletedRows(i))
-                    booAssigned = True
+                    blnAssigned = True
                     Exit For
                 End If
             Next
 
-            If Not booAssigned Then
+            If Not blnAssigned Then
                 lt.Add(objDayBell.DeletedRows(i))
             End If
         Next

@@ -83,7 +83,7 @@ Partial Public Class norbeRen
 
     Private Sub VerifyDrillAndSetControlsForEditing(ByVal intIndex As Integer)
         Try
-            Dim objDrill As New clsAlarmDrillPair
+            Dim objDrill As clsAlarmDrillPair
             objDrill = objDayDrillInfo.GetTheDrillPair(intIndex)
             DisplayDrillForEditing(objDrill)
 
@@ -241,7 +241,7 @@ Partial Public Class norbeRen
             'Alarm and all-clear name boxes
             cmboxAlarmNameForDrill.Items.Clear()
             cmboxAllClearNameForDrill.Items.Clear()
-            Dim ltNameList As New List(Of String)
+            Dim ltNameList As List(Of String)
             ltNameList = objData.GetAlarmNameListByType(blnIsBellAlarmDrillMode)
             If ltNameList.Count > 0 Then
                 Dim strCompareName As String = "All Clear"      'drameLio Mode

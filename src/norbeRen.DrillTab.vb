@@ -1,10 +1,4 @@
 Imports iBell_Plus_Lib
-Imports iBell_Plus_Lib.clsDefinitions
-Imports iBell_Plus_Lib.clsDayEventInfo
-Imports iBell_Plus_Lib.clsControllerInfo
-Imports iBell_Plus_Lib.mdlGeneral
-Imports iBell_Plus_Lib.clsMessage
-Imports iBell_Plus_Lib.clsDataSource
 
 
 Partial Public Class norbeRen
@@ -325,8 +319,6 @@ Partial Public Class norbeRen
                 ' Build and verify a drill item success
                 ' Add one drill item in the listbox
 
-                Dim intReturn As Integer = intCurrentDayDrillState
-
                 UpdateDayDrillListBox()
 
                 'Preparation for next drill addition
@@ -574,7 +566,7 @@ Partial Public Class norbeRen
             ' DayDrillList.
             If objDayDrillInfo.DrillNum > 0 Then
 
-                Dim lstDrillInfo As New List(Of clsAlarmDrillPair)
+                Dim lstDrillInfo As List(Of clsAlarmDrillPair)
                 lstDrillInfo = objDayDrillInfo.DayDrillList
 
                 For DrillIndex = 0 To objDayDrillInfo.DrillNum - 1
@@ -607,7 +599,7 @@ Partial Public Class norbeRen
 
             If objDayDrillInfo.DrillNum > 0 Then ' DayDrillInfo is initialised with persistent data from the data table or data found on the form
 
-                Dim lstDrillPair As New List(Of clsAlarmDrillPair)
+                Dim lstDrillPair As List(Of clsAlarmDrillPair)
 
                 lstDrillPair = objDayDrillInfo.DayDrillList ' Get the existing List of new DrillPair
 
@@ -805,7 +797,7 @@ Partial Public Class norbeRen
 
             If objDayDrillInfo.DrillNum > 0 Then ' DayDrillInfo is initialised with persistent data from the data table or data found on the form
 
-                Dim lstDrillPair As New List(Of clsAlarmDrillPair)
+                Dim lstDrillPair As List(Of clsAlarmDrillPair)
 
                 lstDrillPair = objDayDrillInfo.DayDrillList ' Get the existing List of new DrillPair
 

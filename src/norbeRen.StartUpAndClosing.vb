@@ -12,7 +12,7 @@ Partial Public Class norbeRen
     ''' This handler runs only when the tab control's DrawMode is set to owner-draw. The selected
     ''' tab's caption is drawn bold and red, and every other tab's caption is drawn black.
     ''' </summary>
-    Private Sub TabControl1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles tbTabs.DrawItem
+    Private Sub tbTabs_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles tbTabs.DrawItem
         Dim tc As TabControl = DirectCast(sender, TabControl)
         Dim g As Graphics = e.Graphics
         Dim f As Font = tc.Font
@@ -150,7 +150,7 @@ Partial Public Class norbeRen
         MessageBox.Show(objHardwareInfo.GetAndConvertIDs)
     End Sub
 
-    Private Sub MyApplication_()
+    Private Sub TerminateIfAnInstanceIsRunning()
         ' The mutex is named after the product, so every copy of the program opens the same one.
         ' WaitOne with a zero timeout returns at once and is False when another process already
         ' holds it.
@@ -177,7 +177,7 @@ Partial Public Class norbeRen
     ''' The current process is included in the count, so True means at least one other process with
     ''' the same name is running.
     ''' </summary>
-    Private Function GetProcessorName() As Boolean
+    Private Function AnotherCopyIsRunning() As Boolean
         Dim currentProcess As Process = Process.GetCurrentProcess()
         Dim strProcessName As String = currentProcess.ProcessName
         Dim processes() As Process = Process.GetProcessesByName(strProcessName)

@@ -352,8 +352,6 @@ Partial Public Class norbeRen
             intTotalWeeks = arrWeeksOnSameLineID.Length - 2
 
             If intTotalWeeks >= 0 Then
-                Dim intTotalWeeksFromID() As String = {"-1"}
-
                 For intIndex = 0 To intTotalWeeks
 
                     blnPerTermWeekDataExit = False

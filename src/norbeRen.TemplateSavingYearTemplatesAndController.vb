@@ -424,7 +424,6 @@ Partial Public Class norbeRen
         'save each template as an underscore separated string
         'save the string into the table TemplateDay / TemplateWeek / TemplateTerm
         If Not objTemplateDataState.IsChanged Then Exit Function
-        Dim blnStop As Boolean = False
         Dim strSelectedTemplateDayName As String = ""
         Dim strSelectedTemplateWeekName As String = ""
         Dim strTemplateSettings As String = ""
@@ -465,12 +464,12 @@ Partial Public Class norbeRen
                             strTemplateSettings = strTemplateSettings & "-1" & "_"     'add -1 if day = "No School Bell Day"
                         Else
                             'loop through template day dataset and get the ID of the template day name
-                            Dim onetD As TemplateData
-                            For Each onetD In ltTemplateDayDataList
-                                If onetD.Name.Equals(strSelectedTemplateDayName) Then
+                            Dim objTemplateDay As TemplateData
+                            For Each objTemplateDay In ltTemplateDayDataList
+                                If objTemplateDay.Name.Equals(strSelectedTemplateDayName) Then
                                     ' Every template day with this name appends its ID, so names
                                     ' must be unique to keep exactly one entry per row.
-                                    strTemplateSettings = strTemplateSettings & CStr(onetD.ID) & "_"    'remember each template day settings for each day of the week as underscore separated string
+                                    strTemplateSettings = strTemplateSettings & CStr(objTemplateDay.ID) & "_"    'remember each template day settings for each day of the week as underscore separated string
                                     blnDayExists = True
                                 End If
                             Next
@@ -499,10 +498,10 @@ Partial Public Class norbeRen
                             End If
                         Else
                             'loop through template week dataset and get the ID of the template week name
-                            Dim onetW As TemplateData
-                            For Each onetW In ltTemplateWeekDataList
-                                If onetW.Name.Equals(strSelectedTemplateWeekName) Then
-                                    strTemplateSettings = strTemplateSettings & CStr(onetW.ID) & "_"    'remember each template week settings for each week of the term as underscore separated string
+                            Dim objTemplateWeek As TemplateData
+                            For Each objTemplateWeek In ltTemplateWeekDataList
+                                If objTemplateWeek.Name.Equals(strSelectedTemplateWeekName) Then
+                                    strTemplateSettings = strTemplateSettings & CStr(objTemplateWeek.ID) & "_"    'remember each template week settings for each week of the term as underscore separated string
                                     blnDayExists = True
                                 End If
                             Next
@@ -646,7 +645,7 @@ Partial Public Class norbeRen
         Dim strTableName As String = "TemplateDay"
         If rdbtnTemplateWeek.Checked Then strTableName = "TemplateWeek"
         btnApplyYearTemplate.Enabled = False
-        Dim dtTemplate As New DataTable
+        Dim dtTemplate As DataTable
         dtTemplate = objData.GetDataTable(strTableName)
 
         If dtTemplate Is Nothing Or IsDBNull(dtTemplate) Then
@@ -751,7 +750,6 @@ Partial Public Class norbeRen
     End Sub
 
     Private Sub SetupAutoClosingTimer()
-        Dim strDayMessage As String = ""
         'Close the program automatically shortly before midnight
         Dim dtmStartTime As DateTime = Convert.ToDateTime(CStr(Today) & " 11:58:00 PM")
         ' CStr(Today) gives the date alone, because Visual Basic leaves out a midnight time. The

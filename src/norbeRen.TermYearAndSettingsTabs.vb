@@ -156,10 +156,10 @@ Partial Public Class norbeRen
 
         If Me.intCurrentYearTermTotal >= 1 Then
             Me.blnCurrentYearIsDefined = True
-            Me.intCurrentTermNo = 1
+            intCurrentTermNo = 1
             Me.btnTermRightArrow.Enabled = True
         Else
-            Me.intCurrentTermNo = 0
+            intCurrentTermNo = 0
             Me.btnTermRightArrow.Enabled = False
         End If
 
@@ -264,8 +264,6 @@ Partial Public Class norbeRen
         objTermInfo.StartDate = dtStartDate
         objTermInfo.EndDate = dtEndDate
 
-        Dim blnIsLeapYear As Boolean = Date.IsLeapYear(intYear)
-
         Dim ltTermDateRowsList As List(Of DataRow)
 
         ltTermDateRowsList = New List(Of DataRow)
@@ -288,7 +286,6 @@ Partial Public Class norbeRen
 
         ' Highest column index, which is Sunday.
         Dim intMaxDayOfWeek As Integer = 6
-        Dim intTotalDays As Integer = intTermEndDayOfYear - intTermStartDayOfYear
 
         Dim strEmptyCell As String = ""
         Dim strDateEachWeek(7) As String
@@ -450,7 +447,7 @@ Partial Public Class norbeRen
             Me.ltYearTermInfoList = New List(Of TermInfo)
         End If
 
-        Dim rowYearIndex As DataRow = Me.objData.GetRowByFieldValue("YearIndex", "Year_No", objTemplateInYear.CurrentYear)
+        Dim rowYearIndex As DataRow = objData.GetRowByFieldValue("YearIndex", "Year_No", objTemplateInYear.CurrentYear)
 
         If IsDBNull(rowYearIndex) Or rowYearIndex Is Nothing Then
             'data row could not be found
@@ -675,7 +672,7 @@ Partial Public Class norbeRen
         Try
             'show popup window 
             Me.objfclsSetupSchoolTermsAndHolidays = New fclsSetupSchoolTermsAndHolidays
-            Dim dlgResult As Integer = Me.objfclsSetupSchoolTermsAndHolidays.ShowDialog()
+            Me.objfclsSetupSchoolTermsAndHolidays.ShowDialog()
             Me.objfclsSetupSchoolTermsAndHolidays.Dispose()
 
             If clsDataSource.TodaysTimetableIsChanged Then

@@ -4,7 +4,6 @@ Imports norbeRen.MyDataGridView.MyDataGridView 'This is a self-defined user cont
 Imports norbeRen.MyTemplateWeekDataGridView.TemplateWeekDataGridView 'This is a self-defined user control
 Partial Class norbeRen
     Inherits System.Windows.Forms.Form
-    Private str_iBellRoot As String
 
     Private Sub DigitalTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DigitalTimer.Tick
         txtboxTime.Text = Now().ToLongTimeString
@@ -25,7 +24,7 @@ Partial Class norbeRen
     ''' Template names are reloaded on each visit to the Year tab, so templates created elsewhere
     ''' appear.
     ''' </summary>
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbTabs.SelectedIndexChanged
+    Private Sub tbTabs_YearTabSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbTabs.SelectedIndexChanged
         If tbTabs.SelectedTab Is tpYear Then
             UpdateTemplateNameListOnYearTab()
         End If
