@@ -289,7 +289,7 @@ Public Class clsDayDrillInfo
                 For i = 0 To intDrillNum - 1
                     ' In edit mode the row being edited is skipped, so its own unchanged times
                     ' never count as a clash.
-                    If intMode = 2 And i <> intEditedDrillIndex Then
+                    If intMode = gcintEdit And i <> intEditedDrillIndex Then
                         If objDrill.StartTime = ltDrills(i).StartTime Then
                             MsgBox("The start time is the same as the start time of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
@@ -323,7 +323,7 @@ Public Class clsDayDrillInfo
                             Return (False)
                         End If
                     End If
-                    If intMode = 4 Then
+                    If intMode = gcintAdd Then
                         If objDrill.StartTime = ltDrills(i).StartTime Then
                             MsgBox("The start time is the same as the start time of the drill in row " & i + 1 & " in the list box." & vbCrLf & "Pleasea change the time.")
                             Return (False)
@@ -390,7 +390,7 @@ Public Class clsDayDrillInfo
 
                 ' The edited pair replaces the old one at the same index. The list is re-sorted by
                 ' start time only when the start time changed.
-                If intMode = 2 Then
+                If intMode = gcintEdit Then
                     Dim TimeChanged As Boolean = False
                     If objDrill.StartTime <> ltDrills(intEditedDrillIndex).StartTime Then
                         TimeChanged = True
@@ -427,7 +427,7 @@ Public Class clsDayDrillInfo
             Else
                 ' Mode 6 is reached only when the list is empty, so there is nothing to clash
                 ' with. Any other mode on an empty list is rejected.
-                If intMode = 6 Then
+                If intMode = gcintNewDrill Then
                     ltDrills.Add(objDrill)
                 Else
                     MsgBox("Update() Error: invalid mode.")

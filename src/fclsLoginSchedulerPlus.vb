@@ -118,7 +118,7 @@ Public Class fclsLoginSchedulerPlus
             intLoginCount = intLoginCount + 1
         End If
 
-        If (strLoginName.Length < 2 AndAlso intLoginCount >= 5) Then
+        If (strLoginName.Length < 2 AndAlso intLoginCount >= gcintMaxLoginAttempts) Then
             Me.DialogResult = Windows.Forms.DialogResult.Abort
             Me.Close()
             Return
@@ -143,7 +143,7 @@ Public Class fclsLoginSchedulerPlus
                 Me.Close()
             Else
                 If (blnIsAdminLogin) Then
-                    If (intLoginCountAdmin < 3) Then
+                    If (intLoginCountAdmin < gcintMaxAdminLoginAttempts) Then
                         MsgBox("Invalid username or password.")
                     Else
                         MsgBox("Invalid username or password. " & vbCrLf & _
@@ -153,7 +153,7 @@ Public Class fclsLoginSchedulerPlus
                         Me.Close()
                     End If
                 Else
-                    If (intLoginCount < 5) Then
+                    If (intLoginCount < gcintMaxLoginAttempts) Then
                         MsgBox("Invalid username or password.")
                     Else
                         MsgBox("Invalid username or password. " & vbCrLf & _

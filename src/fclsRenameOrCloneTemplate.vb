@@ -76,8 +76,8 @@ Public Class fclsRenameOrCloneTemplate
         End If
         ' Lengths are checked on the untrimmed text, so spaces count toward the 30 and a name of
         ' only spaces is accepted.
-        If strNewName.Length > 30 Then
-            MsgBox("The name is too long. The maximum length is " & 30 & " charachers.")
+        If strNewName.Length > gcintTemplateNameMaxLength Then
+            MsgBox("The name is too long. The maximum length is " & gcintTemplateNameMaxLength & " charachers.")
             Me.DialogResult = Windows.Forms.DialogResult.None
             Exit Sub
         End If

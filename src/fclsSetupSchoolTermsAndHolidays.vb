@@ -113,7 +113,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     ' "no term chosen" value, so it must be changed everywhere together.
     ltTermNameDropDownList.Add("Select or type.") 'default item for Term dropdown list
     Dim intIndexNo As Integer
-    For intIndexNo = 1 To 12
+    For intIndexNo = gcintMinTermTotal To gcintMaxTermTotal
       ltTermNameDropDownList.Add(CStr(intIndexNo)) '1 to 12 need to be converted to String
     Next
     cmboxTermNumberList.DataSource = ltTermNameDropDownList
@@ -1525,7 +1525,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       e.Handled = True
       intTermMsgCount += 1
       If intTermMsgCount Mod 2 = 0 Then
-        MsgBox("Please use a number between " & 1 & " and " & 12, MsgBoxStyle.OkOnly)
+        MsgBox("Please use a number between " & gcintMinTermTotal & " and " & gcintMaxTermTotal, MsgBoxStyle.OkOnly)
         intTermMsgCount = 0
       End If
     ElseIf Not String.IsNullOrEmpty(cmboxTermNumberList.Text) And IsNumeric(cmboxTermNumberList.Text) Then
@@ -1563,10 +1563,10 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       dtPickerTermEndDate.Enabled = False
     ElseIf IsNumeric(cmboxTermNumberList.Text) Then
       intTermNumber = CInt(cmboxTermNumberList.Text)
-      If intTermNumber > 12 Or intTermNumber < 1 Then
+      If intTermNumber > gcintMaxTermTotal Or intTermNumber < gcintMinTermTotal Then
         MsgBox("Invalid term number. Term number is between 1 and " & 12 & ".", MsgBoxStyle.OkOnly)
         ' An out-of-range number is replaced by 12, the highest allowed term number.
-        cmboxTermNumberList.Text = CStr(12)
+        cmboxTermNumberList.Text = CStr(gcintMaxTermTotal)
         cmboxTermNumberList.Focus()
       Else
         dtPickerTermStartDate.Enabled = True

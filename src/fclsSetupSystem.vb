@@ -419,17 +419,17 @@ Public Class fclsSetupSystem
             EnableControls(blnIsAdminLogin)
         Else
             If blnIsAdminLogin Then
-                If intAdminClickCnt < 3 Then
+                If intAdminClickCnt < gcintMaxAdminLoginAttempts Then
                     MsgBox("Invalid username or password.")
                 Else
-                    MsgBox("Invalid username or password. " & 3 & " login attempts failed. The window is closing.")
+                    MsgBox("Invalid username or password. " & gcintMaxAdminLoginAttempts & " login attempts failed. The window is closing.")
                     Me.Close()
                 End If
             Else
-                If intUserClickCnt < 5 Then
+                If intUserClickCnt < gcintMaxLoginAttempts Then
                     MsgBox("Invalid username or password.")
                 Else
-                    MsgBox("Invalid username or password. " & 5 & " login attempts failed. The window is closing.")
+                    MsgBox("Invalid username or password. " & gcintMaxLoginAttempts & " login attempts failed. The window is closing.")
                     Me.Close()
                 End If
             End If

@@ -75,7 +75,7 @@ Public Class fclsSpecialEvent
         blnInvalidMaxBells = False
         nudIntervalMin.Visible = False
         ' The maximum number of bells left, for example 250 entries give 300 - 250 + 1 = 51.
-        intMaxNumOfBells = 300 - ltDayBellGridData.Count + 1
+        intMaxNumOfBells = gcintMaxBellsPerDay - ltDayBellGridData.Count + 1
         ' One more is allowed when the list is not full and the row is not its last entry.
         If Not blnDayBellIsFull And intRowIndex + 1 < ltDayBellGridData.Count Then intMaxNumOfBells += 1
         txtboxID.Text = "#" & intBellTitleID
@@ -137,12 +137,12 @@ Public Class fclsSpecialEvent
         End If
 
         ' Backspace stays allowed so an over-long title can still be shortened.
-        If txtboxTitle.Text.Length >= 25 AndAlso Asc(e.KeyChar) <> Keys.Back Then 'when the length reaches the max
+        If txtboxTitle.Text.Length >= gcintBellTitleMaxLength AndAlso Asc(e.KeyChar) <> Keys.Back Then 'when the length reaches the max
             Beep()
             e.Handled = True
             WarnTitle += 1
             If WarnTitle Mod 2 = 0 Then
-                MsgBox("The loop session title is too long. The max number of characters is " & 25 & ".")
+                MsgBox("The loop session title is too long. The max number of characters is " & gcintBellTitleMaxLength & ".")
                 WarnTitle = 0
             End If
         End If
@@ -150,8 +150,8 @@ Public Class fclsSpecialEvent
 
     Private Sub txtboxTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtboxTitle.TextChanged
         'This is an assistant to control the length of loop session titles but it will be covered by txtboxTitle_KeyPress event
-        If txtboxTitle.Text.Length > 25 Then
-            MsgBox("The title length exceeds the limit " & 25 & ". Please reduce it.")
+        If txtboxTitle.Text.Length > gcintBellTitleMaxLength Then
+            MsgBox("The title length exceeds the limit " & gcintBellTitleMaxLength & ". Please reduce it.")
             txtboxTitle.BackColor = Drawing.Color.LightBlue
         Else
             txtboxTitle.BackColor = Drawing.Color.White
@@ -181,7 +181,7 @@ Public Class fclsSpecialEvent
                 ' For example, 8:00 AM with 15 minutes added gives 480 + 15 = 495, which is within
                 ' 1440 minutes in a day.
                 Dim intTotalMinutes As Integer = intHr * 60 + intMin + intDeltaSec
-                If intTotalMinutes >= 1440 Then 'overlap the end of a day
+                If intTotalMinutes >= gcintTotalMinutesPerDay Then 'overlap the end of a day
                     MsgBox("The end time of the bells is beyond the time of the day. The bells cannot be set.")
                     blnEndTimebeyondTheDay = True
                     txtboxEndTime.Text = ""
@@ -284,8 +284,8 @@ Public Class fclsSpecialEvent
         If String.IsNullOrEmpty(txtboxTitle.Text) Then
             MsgBox("Title is empty. Please input a title.")
             blnSuccessfulRun = False
-        ElseIf txtboxTitle.Text.Length > 25 Then
-            MsgBox("The title exceeds the maximum length of " & 25 & ". Please reduce it.")
+        ElseIf txtboxTitle.Text.Length > gcintBellTitleMaxLength Then
+            MsgBox("The title exceeds the maximum length of " & gcintBellTitleMaxLength & ". Please reduce it.")
             txtboxTitle.BackColor = Drawing.Color.LightBlue
             blnSuccessfulRun = False
         ElseIf String.IsNullOrEmpty(nudBellNum.Text) Then
@@ -540,8 +540,8 @@ Public Class fclsSpecialEvent
         End If
 
         ' At 300 or more entries, the last entry is dropped and the list is flagged full.
-        If ltDayBellGridData.Count >= 300 Then
-            MsgBox("The number of bells has reached the maximum of " & 300 & " bells per day. No more bells can be set.")
+        If ltDayBellGridData.Count >= gcintMaxBellsPerDay Then
+            MsgBox("The number of bells has reached the maximum of " & gcintMaxBellsPerDay & " bells per day. No more bells can be set.")
             blnDayBellIsFull = True
             ltDayBellGridData.Remove(ltDayBellGridData(ltDayBellGridData.Count - 1))
         End If

@@ -250,16 +250,16 @@ Partial Public Class norbeRen
     Private Sub nudAlarmLoopNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudAlarmRepeatNo.TextChanged
         ' TextChanged and ValueChanged both cap the value at 199. Setting it to 199 fires
         ' ValueChanged again, but the check then fails and stops the recursion.
-        If nudAlarmRepeatNo.Value > 199 Then
-            MsgBox("The maximum value for Alarm Loop No is " & 199 & ".")
-            nudAlarmRepeatNo.Value = 199 : nudAlarmRepeatNo.Focus()
+        If nudAlarmRepeatNo.Value > gcintMaxAlarmLoopNo Then
+            MsgBox("The maximum value for Alarm Loop No is " & gcintMaxAlarmLoopNo & ".")
+            nudAlarmRepeatNo.Value = gcintMaxAlarmLoopNo : nudAlarmRepeatNo.Focus()
         End If
     End Sub
 
     Private Sub nudAlarmLoopNo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudAlarmRepeatNo.ValueChanged
-        If nudAlarmRepeatNo.Value > 199 Then
-            MsgBox("The maximum value for Alarm Loop No is " & 199 & ".")
-            nudAlarmRepeatNo.Value = 199 : nudAlarmRepeatNo.Focus()
+        If nudAlarmRepeatNo.Value > gcintMaxAlarmLoopNo Then
+            MsgBox("The maximum value for Alarm Loop No is " & gcintMaxAlarmLoopNo & ".")
+            nudAlarmRepeatNo.Value = gcintMaxAlarmLoopNo : nudAlarmRepeatNo.Focus()
         End If
         btnCancelEditingAlarm.Enabled = True : btnSaveAlarmSettings.Enabled = True
         ' Programmatic changes also fire this handler. ShowAlarm_AllClearDetails creates a fresh

@@ -57,7 +57,7 @@ Partial Public Class norbeRen
         End If
 
         ' IsFull is checked after every outcome, including cancel, against the 300-bell limit.
-        If objDayBell.RowList.Count >= 300 Then
+        If objDayBell.RowList.Count >= gcintMaxBellsPerDay Then
             objDayBell.IsFull = True
         End If
 
@@ -218,7 +218,7 @@ Partial Public Class norbeRen
         Next
 
         ' add one more to the row list if row list count is less than 300
-        If ltNewRowList.Count < intRowCount And intRowCount < 300 Then
+        If ltNewRowList.Count < intRowCount And intRowCount < gcintMaxBellsPerDay Then
             ' Editing an existing row copies every row but the empty one, so one empty row is
             ' added back here. Example: 4 rows holding 3 bells, with row 2 edited, gives 3 copied
             ' rows, and 3 < 4 adds an empty fourth row. A bell set on the empty row leaves the
@@ -256,7 +256,7 @@ Partial Public Class norbeRen
         Dim intLoopCounter As Integer = intNoOfRows - 1
 
         ' check if the row list has 300 rows and start time is null
-        If objDayBell.RowList.Count >= 300 AndAlso
+        If objDayBell.RowList.Count >= gcintMaxBellsPerDay AndAlso
             Not String.IsNullOrEmpty(objDayBell.RowList(intNoOfRows).Start) Then
 
             ' With 300 or more rows and a start time in the last row there is no empty row, so the
@@ -406,7 +406,7 @@ Partial Public Class norbeRen
             ' add a new empty row to the day bell row list if the current row is the
             ' last empty row and the row list count is less than 300
             If objDayBell.CellInfo.RowNumberInChange = MyDataGridViewDay.RowCount - 1 Then
-                If objDayBell.RowList.Count < 300 Then
+                If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
 
                     objDayBell.IsFull = False
                     objDayBell.RowList.Add(New DayGridData)
@@ -435,7 +435,7 @@ Partial Public Class norbeRen
             If objDayBell.CellInfo.RowNumberInChange = MyDataGridViewDay.RowCount - 1 _
                 And objDayBell.IsFull Then
                 MsgBox("The number of bells has reached the maximum of " & _
-                       CStr(300) & " per day. No more bell can be set.")
+                       CStr(gcintMaxBellsPerDay) & " per day. No more bell can be set.")
             End If
 
         Else ' if user choose not to keep the new settings
@@ -582,7 +582,7 @@ Partial Public Class norbeRen
             ' reset current row to updated status
             objDayBell.ResetBlnIndicators()
 
-            If objDayBell.RowList.Count < 300 Then
+            If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                 objDayBell.IsFull = False
             Else
                 objDayBell.IsFull = True
@@ -635,7 +635,7 @@ Partial Public Class norbeRen
     End Sub
 
     Private Sub cmboxBellTitle_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cmboxBellTitle.KeyPress
-        ValidateKeyInput(e, cmboxBellTitle, 25)
+        ValidateKeyInput(e, cmboxBellTitle, gcintBellTitleMaxLength)
     End Sub
 
     ''' <summary>

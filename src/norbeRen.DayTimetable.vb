@@ -79,7 +79,7 @@ Partial Public Class norbeRen
             End If
         Next i
 
-        If lt.Count < 300 Then
+        If lt.Count < gcintMaxBellsPerDay Then
             ' Template mode (1), and dates from today on, get a trailing blank row to type a new
             ' bell into. Past dates and any other mode get none, so no bell can be added there.
             If objDayBell.CurrentMode = 1 Or (objDayBell.CurrentMode = 0 And objDayBell.CurrentDate >= Today) Then
@@ -88,7 +88,7 @@ Partial Public Class norbeRen
         End If
 
         objDayBell.RowList = lt
-        If objDayBell.RowList.Count < 300 Then
+        If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
             objDayBell.IsFull = False
         Else
             objDayBell.IsFull = True
@@ -430,8 +430,8 @@ LABEL_PROCESS_COMPLETE:
 
         ' Rows that Undo restored can push the count past the daily maximum, and such a list is
         ' not saved.
-        If objDayBell.RowList.Count > 300 Then
-            MsgBox("The number of bells exceed the maximum of " & 300 & " per day. The Bell settings cannot be saved.")
+        If objDayBell.RowList.Count > gcintMaxBellsPerDay Then
+            MsgBox("The number of bells exceed the maximum of " & gcintMaxBellsPerDay & " per day. The Bell settings cannot be saved.")
             Exit Sub
         End If
 
@@ -439,7 +439,7 @@ LABEL_PROCESS_COMPLETE:
             If Not ProcessAndSaveDayBell() Then Exit Sub
 
             objDayBell.ResetBlnIndicators()
-            If objDayBell.RowList.Count < 300 Then
+            If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                 objDayBell.IsFull = False
             Else
                 objDayBell.IsFull = True
@@ -560,7 +560,7 @@ LABEL_PROCESS_COMPLETE:
         Dim strBellSetting As String = ""
 
         If objDayBell.RowList.Count > 1 Then
-            If objDayBell.RowList.Count = 300 Then
+            If objDayBell.RowList.Count = gcintMaxBellsPerDay Then
                 intMax = objDayBell.RowList.Count - 1
             Else
                 ' Below 300 rows the last row is the blank entry row and is left out. With 5 rows,
@@ -599,13 +599,13 @@ LABEL_PROCESS_COMPLETE:
                             objDayBell.RowList.Insert(o.Index, DirectCast(o.Data, DayGridData))
                         Next
 
-                        If objDayBell.RowList.Count < 300 Then
+                        If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                             objDayBell.IsFull = False
                         Else
                             objDayBell.IsFull = True
                             ' If restoring pushes the count past 300, the last row is dropped so
                             ' the count stays at 300.
-                            If objDayBell.RowList.Count > 300 Then
+                            If objDayBell.RowList.Count > gcintMaxBellsPerDay Then
                                 objDayBell.RowList.Remove(objDayBell.RowList(objDayBell.RowList.Count - 1))
                             End If
                         End If
@@ -718,7 +718,7 @@ LABEL_PROCESS_COMPLETE:
                 If objDayBell.RowList.Count < 1 Or objDayBell.IsFull Then
                     objDayBell.RowList.Add(New DayGridData)
 
-                    If objDayBell.RowList.Count < 300 Then
+                    If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                         objDayBell.IsFull = False
                     Else
                         objDayBell.IsFull = True

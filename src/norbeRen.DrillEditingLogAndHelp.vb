@@ -92,7 +92,7 @@ Partial Public Class norbeRen
             objDayDrillInfo.EditedDrillIndex = intIndex
 
             'Set the state to 'edit mode'
-            intCurrentDayDrillState = 2
+            intCurrentDayDrillState = gcintEdit
 
             btnNewDrill.Enabled = False
         Catch ex As Exception
@@ -117,7 +117,7 @@ Partial Public Class norbeRen
             End If
 
             If lstboxDayDrills.SelectedItems.Count > 0 Then
-                intCurrentDayDrillState = 2
+                intCurrentDayDrillState = gcintEdit
                 ' The selected index in lstboxDayDrills is passed on as the drill pair index in
                 ' objDayDrillInfo, so both must list the drills in the same order.
                 VerifyDrillAndSetControlsForEditing(lstboxDayDrills.SelectedIndex)
@@ -211,7 +211,7 @@ Partial Public Class norbeRen
                     'Differentiate between Scheduled or Day Drill list
                     If dtpDrillDate.Value.Date = dtDate Then
                         'Reset all controls in the day drill section
-                        intCurrentDayDrillState = 0
+                        intCurrentDayDrillState = gcintInitial
                         InitialiseDrillTab()
                     Else
                         'Reset all controls in the scheduled drill section
@@ -286,20 +286,20 @@ Partial Public Class norbeRen
         btnSaveAlarmSettings.Enabled = True
 
         'Reset the flag to false
-        If intCurrentAlarmState = 2 Then objEditedAlarm.IsSaved = False
+        If intCurrentAlarmState = ENT_ALARM_STATE.SAVED_ALARM Then objEditedAlarm.IsSaved = False
     End Sub     'txtboxSelectedAudioFile_TextChanged
 
     Private Sub dtpDrillStart_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpDrillStart.ValueChanged
         ' State 0 means no drill is being created or edited, so value changes in that state do not
         ' enable saving or cancelling.
-        If intCurrentDayDrillState <> 0 Then
+        If intCurrentDayDrillState <> gcintInitial Then
             btnSaveDayDrill.Enabled = True
             btnCancelEditingDrill.Enabled = True
         End If
     End Sub     'dtpDrillStart_ValueChanged
 
     Private Sub dtpDrillEnd_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpDrillEnd.ValueChanged
-        If intCurrentDayDrillState <> 0 Then
+        If intCurrentDayDrillState <> gcintInitial Then
             btnSaveDayDrill.Enabled = True
             btnCancelEditingDrill.Enabled = True
         End If

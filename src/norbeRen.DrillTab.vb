@@ -27,7 +27,7 @@ Partial Public Class norbeRen
 
         ' State 5 means a past day is being shown; its list is cleared so the new drill does not
         ' join that day's entry.
-        If intCurrentDayDrillState = 5 Then
+        If intCurrentDayDrillState = gcintReadOnly Then
             InitialiseDayDrillListSection()
         End If
 
@@ -35,7 +35,7 @@ Partial Public Class norbeRen
 
         ' State 6 marks a new drill, and btnSaveDayDrill_Click uses it to look up whether the
         ' chosen date already has an entry.
-        intCurrentDayDrillState = 6
+        intCurrentDayDrillState = gcintNewDrill
 
         btnCancelEditingDrill.Enabled = True
 
@@ -63,7 +63,7 @@ Partial Public Class norbeRen
     ''' <remarks>Initially build drill and display</remarks>
     Private Sub InitialiseDrillEditingSection()
         Try
-            intCurrentDayDrillState = 0
+            intCurrentDayDrillState = gcintInitial
 
 
             UpdateTwoNameBoxesOnDrillTab()
@@ -160,7 +160,7 @@ Partial Public Class norbeRen
 
         ' Note that one drill at a time is saved by clicking save button.
 
-        intCurrentDayDrillState = 0
+        intCurrentDayDrillState = gcintInitial
 
         btnNewDrill.Enabled = True
         btnCancelEditingDrill.Enabled = False
@@ -178,7 +178,7 @@ Partial Public Class norbeRen
 
         ' The state is set to 0 before the picker texts are cleared, so the ValueChanged handler
         ' exits at once and raises no past-date message during the reset.
-        intCurrentDayDrillState = 0
+        intCurrentDayDrillState = gcintInitial
 
         btnNewDrill.Enabled = True
 
@@ -235,7 +235,7 @@ Partial Public Class norbeRen
             ' Datarow is the reference to a Day Drill of a date
             ' Check if there is a DayDrill per a date. If not, object data is Nothing
 
-            If intCurrentDayDrillState = 6 Then
+            If intCurrentDayDrillState = gcintNewDrill Then
                 ' a) A drill entry on a date doesn't exist
                 ' b) A drill entry on a date exist, call the GetRow command, DayDrillInfo is reinitialised to get the DrillSettings and it is displayed 
                 '    for operator to consider
@@ -245,7 +245,7 @@ Partial Public Class norbeRen
                     ' The same date is already loaded with a stored ID, so the new drill is added
                     ' to that entry without reading the table again.
                     If objDayDrillInfo.ID > 0 Then ' DayDrillInfo contains a drill entry
-                        intCurrentDayDrillState = 4
+                        intCurrentDayDrillState = gcintAdd
                     Else ' There isn't a DayDrillInfo that has also not got an ID
                         ' Note: Such a case could exist when a drill entry (rowDrill) is read back from the database table but not used to populate DayDrillInfo
 
@@ -268,7 +268,7 @@ Partial Public Class norbeRen
 
                                 MsgBox("A drill entry exists on the date already." & vbNewLine &
                                        "This drill will be verified for adding to the drill entry.")
-                                intCurrentDayDrillState = 4 ' DayDrillInfo contains a drill entry
+                                intCurrentDayDrillState = gcintAdd ' DayDrillInfo contains a drill entry
 
                             End If
 
@@ -298,7 +298,7 @@ Partial Public Class norbeRen
                             MsgBox("A drill entry exists on the date already." & vbNewLine &
                                    "This drill will be verified for adding to the drill entry.")
 
-                            intCurrentDayDrillState = 4 ' DayDrillInfo contains a drill entry 
+                            intCurrentDayDrillState = gcintAdd ' DayDrillInfo contains a drill entry 
 
                         End If
 
@@ -387,7 +387,7 @@ Partial Public Class norbeRen
                 ' Update controller if latest info has been updated to database
                 ' The aim here is to update controller if today's drill have been changed.
 
-                If intCurrentDayDrillState = 6 Then
+                If intCurrentDayDrillState = gcintNewDrill Then
                     rwDrillDataRow = objData.GetDrillRowByDate(dtpDrillDate.Value.Date, blnIsBellAlarmDrillMode)
                     objDayDrillInfo.ID = rwDrillDataRow("ID")
                 End If
@@ -703,7 +703,7 @@ Partial Public Class norbeRen
 
         ' State 5 is a day before today: its inputs are emptied and locked, and the calendar is
         ' coloured yellow.
-        If intCurrentDayDrillState = 5 Then
+        If intCurrentDayDrillState = gcintReadOnly Then
             ' Editing a day of past
 
             cmboxAlarmNameForDrill.Text = ""
@@ -772,7 +772,7 @@ Partial Public Class norbeRen
                 ' State 5 is set before the picker's date is changed below, so
                 ' dtpDrillDate_ValueChanged sees state 5 and does not reject a past date while an
                 ' old entry is being shown.
-                intCurrentDayDrillState = 5
+                intCurrentDayDrillState = gcintReadOnly
 
                 'Update Drill date
                 dtpDrillDate.Enabled = False
@@ -823,12 +823,12 @@ Partial Public Class norbeRen
 
         ' It is important to set a date on each event because a date is the primary key in the database.
 
-        If intCurrentDayDrillState = 0 Then
+        If intCurrentDayDrillState = gcintInitial Then
             Exit Sub ' No date, event info can be set. 'Validation: a valid date has to be picked up before event info
         End If
 
         ' Outside state 5, a date before today is refused and the picker is cleared.
-        If Not intCurrentDayDrillState = 5 Then
+        If Not intCurrentDayDrillState = gcintReadOnly Then
 
             If dtpDrillDate.Value.Date < Date.Today Then ' Set a date earlier than today
                 ' DayDrillInfo uninitialised, DrillDate property is today's date

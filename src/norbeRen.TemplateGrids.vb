@@ -620,7 +620,7 @@ Partial Public Class norbeRen
         ' KeyPress runs before the key is applied, so Text is the value before this key. At 30
         ' characters Enter and Backspace still pass, so the name can be created or shortened; other
         ' keys are swallowed and every second rejection shows the message.
-        If strNewName.Length >= 30 AndAlso e.KeyChar <> Chr(13) Then
+        If strNewName.Length >= gcintTemplateNameMaxLength AndAlso e.KeyChar <> Chr(13) Then
 
             ' ASCII # 8 = backspace
             If Not e.KeyChar = Chr(8) Then
@@ -630,7 +630,7 @@ Partial Public Class norbeRen
 
                 intTooLongCount += 1
                 If intTooLongCount Mod 2 = 0 Then
-                    MsgBox("The text is too long. The maximum length is " & 30 & " charachers.")
+                    MsgBox("The text is too long. The maximum length is " & gcintTemplateNameMaxLength & " charachers.")
                     intTooLongCount = 0
                 End If
             End If

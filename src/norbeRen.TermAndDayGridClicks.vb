@@ -484,7 +484,7 @@ Partial Public Class norbeRen
                 Dim valueOK As String = MyDataGridViewDay(3, objDayBell.CellInfo.RowNumberInChange).Value
                 MyDataGridViewDay(3, objDayBell.CellInfo.RowNumberInChange).Value = ""
                 ' At most 300 rows per day are allowed.
-                If objDayBell.RowList.Count < 300 Then
+                If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                     objDayBell.IsFull = False
                 Else
                     objDayBell.IsFull = True
@@ -496,11 +496,11 @@ Partial Public Class norbeRen
             ' than 300 rows. The blank row counts toward the limit: committing at 299 rows adds
             ' row 300 and sets IsFull, and once that row is filled no further row is added.
             If objDayBell.CellInfo.RowNumberInChange = MyDataGridViewDay.RowCount - 1 Then
-                If objDayBell.RowList.Count < 300 Then
+                If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                     objDayBell.RowList.Add(New DayGridData)
                     blnNewRowAdded = True
                     blnBellRowAdded = True
-                    If objDayBell.RowList.Count < 300 Then
+                    If objDayBell.RowList.Count < gcintMaxBellsPerDay Then
                         objDayBell.IsFull = False
                     Else
                         objDayBell.IsFull = True
@@ -523,7 +523,7 @@ Partial Public Class norbeRen
             ' commit.
             If blnBellRowAdded = False And objDayBell.IsFull Then
                 MsgBox("The number of bells has reached the limit of " & _
-                        300 & " per day." & vbNewLine & _
+                        gcintMaxBellsPerDay & " per day." & vbNewLine & _
                         "No more bell can be set.")
             Else
                 ' The last row is the blank entry row, so focus moves there for the next bell.

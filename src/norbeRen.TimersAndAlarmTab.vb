@@ -471,17 +471,17 @@ Partial Class norbeRen
             ' Column 0 holds ring seconds, capped at 3600. Column 1 holds pause seconds, capped at
             ' 300.
             If dgvAlarmPattern.CurrentCell.ColumnIndex = 0 Then 'Bell ring duration in seconds
-                If nudRingPauseSec.Value > 3600 Then
+                If nudRingPauseSec.Value > gcintMaxAlarmRingSec Then
                     MsgBox("The maximun ringing duration is 3600 seconds for a bell pulse in an emergency alarm setting.")
                     ' Setting Value raises ValueChanged again, and that nested call writes the
                     ' capped value into the cell.
-                    nudRingPauseSec.Value = 3600
+                    nudRingPauseSec.Value = gcintMaxAlarmRingSec
                     dgvAlarmPattern.CurrentCell.Selected = True
                 End If
             ElseIf dgvAlarmPattern.CurrentCell.ColumnIndex = 1 Then 'Gap duration in seconds
-                If nudRingPauseSec.Value > 300 Then
+                If nudRingPauseSec.Value > gcintMaxAlarmGapSec Then
                     MsgBox("The maximun gap duration is 300 seconds between two bell pulses.")
-                    nudRingPauseSec.Value = 300
+                    nudRingPauseSec.Value = gcintMaxAlarmGapSec
                     dgvAlarmPattern.CurrentCell.Selected = True 'This line used to generate cell group required by the below if statement
                 End If
             End If
@@ -491,7 +491,7 @@ Partial Class norbeRen
             End If
             btnCancelEditingAlarm.Enabled = True
             btnSaveAlarmSettings.Enabled = True
-            If intCurrentAlarmState = 2 Then
+            If intCurrentAlarmState = ENT_ALARM_STATE.SAVED_ALARM Then
                 objEditedAlarm.IsSaved = False
             End If
         Catch ex As Exception
@@ -532,14 +532,14 @@ Partial Class norbeRen
 
     Private Sub nudRingGapNo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudSegmentNo.ValueChanged
         ' At most 9 ring-pause pairs.
-        If nudSegmentNo.Value > 9 Then
+        If nudSegmentNo.Value > gcintMaxRingGapPairNo Then
             MsgBox("The maximum value for Ring-Gap No is 9.")
-            nudSegmentNo.Value = 9
+            nudSegmentNo.Value = gcintMaxRingGapPairNo
             nudSegmentNo.Focus()
         End If
         btnCancelEditingAlarm.Enabled = True
         btnSaveAlarmSettings.Enabled = True
-        If intCurrentAlarmState = 2 Then
+        If intCurrentAlarmState = ENT_ALARM_STATE.SAVED_ALARM Then
             objEditedAlarm.IsSaved = False
         End If
     End Sub
@@ -547,7 +547,7 @@ Partial Class norbeRen
     Private Sub btnSaveAlarmSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveAlarmSettings.Click
         ' On failure the buttons stay as they are so the save can be retried.
         If SaveAlarmSettings() = True Then
-            If intCurrentAlarmState = 2 Then
+            If intCurrentAlarmState = ENT_ALARM_STATE.SAVED_ALARM Then
                 objEditedAlarm.IsSaved = True
             End If
             ' The Drill tab name boxes are refreshed so a newly saved alarm can be chosen there.
