@@ -403,13 +403,13 @@ Public Class clsDataSource
         Dim dbParameter As OleDbParameter
 
         strSql = ""
-        If intType = 1 Then
+        If intType = gcintTemplateDayMode Then
             strSql = "EXECUTE spDeleteTemplateDayRecord"
             strDataTableName = "TemplateDay"
-        ElseIf intType = 2 Then
+        ElseIf intType = gcintTemplateWeekMode Then
             strSql = "EXECUTE spDeleteTemplateWeekRecord"
             strDataTableName = "TemplateWeek"
-        ElseIf intType = 3 Then
+        ElseIf intType = gcintTemplateTermMode Then
             strSql = "EXECUTE spDeleteTemplateTermRecord"
             strDataTableName = "TemplateTerm"
         End If
@@ -612,7 +612,7 @@ Public Class clsDataSource
             End With
 
             Select Case ltTermInfoList(intCounter).Code
-                Case 1
+                Case gcintNew
                     strSql_Terms = "EXECUTE spAddYearTerm"
                     dbSqlCmd_Terms.Parameters.Add(dbParameterYear)
                     dbSqlCmd_Terms.Parameters.Add(dbParameterTermNO)
@@ -620,7 +620,7 @@ Public Class clsDataSource
                     dbSqlCmd_Terms.Parameters.Add(DbParameterEndDate)
                     dbSqlCmd_Terms.Parameters.Add(dbParameterUpdateDate)
 
-                Case 2
+                Case gcintUpdate
                     strSql_Terms = "EXECUTE spUpdateYearTerm"
                     dbSqlCmd_Terms.Parameters.Add(dbParameter)
                     dbSqlCmd_Terms.Parameters.Add(dbParameterYear)
@@ -686,15 +686,15 @@ Public Class clsDataSource
         If IsDBNull(rwRow.Item("Defined_Terms")) Then
             intTermID = rwRow.Item("ID")
             If blnTermFound Then
-                intMode = 1     'add defined_terms
+                intMode = gcintUpdateDefinedTerms     'add defined_terms
             End If
         Else
             intTermID = rwRow.Item("ID")
 
             If Not blnTermFound Then
-                intMode = 3     'remove Defined_Terms and Templated_Terms
+                intMode = gcintDeleteTermsAndTemplate     'remove Defined_Terms and Templated_Terms
             Else
-                intMode = 2     ' remove partial term number
+                intMode = gcintUpdateDefinedAndTemplatedTerms     ' remove partial term number
             End If
 
             ' Find templated term numbers.
@@ -773,7 +773,7 @@ Public Class clsDataSource
         End With
         dbSqlCmd_YearIndex.Parameters.Add(dbParameter)
 
-        If intMode = 3 Then
+        If intMode = gcintDeleteTermsAndTemplate Then
             strSql_YearIndex = "EXECUTE spUpdateYearIndex"
 
             ' Remove defined and templated term numbers.
@@ -817,7 +817,7 @@ Public Class clsDataSource
             End With
             dbSqlCmd_YearIndex.Parameters.Add(dbParameterTemplateType)
 
-        ElseIf intMode = 1 Or intMode = 2 Then
+        ElseIf intMode = gcintUpdateDefinedTerms Or intMode = gcintUpdateDefinedAndTemplatedTerms Then
             strSql_YearIndex = "EXECUTE spUpdateDefinedTermsInYearIndex"
 
             ' Update Defined and templated term numbers.
@@ -934,23 +934,23 @@ Public Class clsDataSource
 
         Dim strSql As String = ""
         Select Case objYearIndexData.Mode
-            Case 3
+            Case gcintDeleteTermsAndTemplate
                 strSql = "EXECUTE spUpdateYearIndex"
                 dbSqlCmd.Parameters.Add(dbParameterDefinedTermNos)
                 dbSqlCmd.Parameters.Add(dbParameterTemplatedTermNos)
                 dbSqlCmd.Parameters.Add(dbParameterTemplateName)
                 dbSqlCmd.Parameters.Add(dbParameterTemplateType)
-            Case 1
+            Case gcintUpdateDefinedTerms
                 strSql = "EXECUTE spUpdateDefinedTermsInYearIndex"
                 dbSqlCmd.Parameters.Add(dbParameterDefinedTermNos)
-            Case 2
+            Case gcintUpdateDefinedAndTemplatedTerms
                 strSql = "EXECUTE spUpdateDefinedAndTemplatedTermsInYearIndex"
                 dbSqlCmd.Parameters.Add(dbParameterDefinedTermNos)
                 dbSqlCmd.Parameters.Add(dbParameterTemplatedTermNos)
-            Case 4
+            Case gcintUpdateTermplatedTerms
                 strSql = "EXECUTE spUpdateTemplatedTermsInYearIndex"
                 dbSqlCmd.Parameters.Add(dbParameterTemplatedTermNos)
-            Case 5
+            Case gcintUpdateTemplateInfo
                 strSql = "EXECUTE spUpdateTemplateInfoInYearIndex"
                 dbSqlCmd.Parameters.Add(dbParameterTemplatedTermNos)
                 dbSqlCmd.Parameters.Add(dbParameterTemplateName)
@@ -1197,14 +1197,14 @@ Public Class clsDataSource
                 End With
 
                 Select Case ltHolidayList(intCount).State
-                    Case 1
+                    Case gcintNew
                         strSql = "EXECUTE spAddOneHoliday"
                         dbSqlCmd.Parameters.Add(dbParameterYearNo)
                         dbSqlCmd.Parameters.Add(dbParameterName)
                         dbSqlCmd.Parameters.Add(dbParameterDate)
                         dbSqlCmd.Parameters.Add(dbParameterUpdateDate)
 
-                    Case 2  ' to change date or name
+                    Case gcintUpdate  ' to change date or name
                         strSql = "EXECUTE spRenameOneHoliday"
                         dbSqlCmd.Parameters.Add(dbParameterID)
                         dbSqlCmd.Parameters.Add(dbParameterName)
@@ -1570,7 +1570,7 @@ Public Class clsDataSource
         ' Set template name in YearIndex to null
         Try
             Dim objYearIndexData As New YearIndexData
-            objYearIndexData.Mode = 5
+            objYearIndexData.Mode = gcintUpdateTemplateInfo
             objYearIndexData.Year = intYearNo
             If UpdateYearIndex(objYearIndexData) Then
                 blnOK = True
@@ -1764,7 +1764,7 @@ Public Class clsDataSource
 
         ' Select the stored procedure for template day, week or term.
         Select Case objData.Type
-            Case 1                      'Template Day
+            Case gcintTemplateDayMode                      'Template Day
                 If objData.ID <> -1 Then
                     strSql = "EXECUTE spUpdateTemplateDay"
                 Else
@@ -1772,7 +1772,7 @@ Public Class clsDataSource
                 End If
                 strDataTableName = "TemplateDay"
 
-            Case 2                      'Template Week
+            Case gcintTemplateWeekMode                      'Template Week
                 If objData.ID <> -1 Then
                     strSql = "EXECUTE spUpdateTemplateWeek"
                 Else
@@ -1780,7 +1780,7 @@ Public Class clsDataSource
                 End If
                 strDataTableName = "TemplateWeek"
 
-            Case 3                      'Template Term
+            Case gcintTemplateTermMode                      'Template Term
                 rwRow = GetRowByFieldValue("TemplateTerm", "Name", objData.Name)
                 If objData.ID <> -1 Then
                     strSql = "EXECUTE spUpdateTemplateTerm"
@@ -2018,11 +2018,11 @@ Public Class clsDataSource
             ' Extract bell timetable against Specific Day
             strDataTableName = ""
             Select Case intTemplateMode
-                Case 1  ' Template Day
+                Case gcintTemplateDayMode  ' Template Day
                     strDataTableName = "TemplateDay"
-                Case 2  ' TemplateWeek
+                Case gcintTemplateWeekMode  ' TemplateWeek
                     strDataTableName = "TemplateWeek"
-                Case 3  ' TemplateTerm
+                Case gcintTemplateTermMode  ' TemplateTerm
                     strDataTableName = "TemplateTerm"
             End Select
 
@@ -2053,7 +2053,7 @@ Public Class clsDataSource
             End If
 
             Select Case intTemplateMode
-                Case 1      ' Template Day
+                Case gcintTemplateDayMode      ' Template Day
                     ' Update specific day timetable
                     objSpecificDayData.BellPointer = intTempID
                     If strTemplateName <> "No School Bell Day" Then
@@ -2123,7 +2123,7 @@ Public Class clsDataSource
                         intIndex += 1
                     Next
 
-                Case 2      'Template Week
+                Case gcintTemplateWeekMode      'Template Week
                     strTemplateDayIDs = rwRow.Item("Day_IDs")
                     ' strTemplateDayIDs is 1_2_3_4_5_6_7_, contained 7 ID numbers and separated by "_".
                     strDayNos = Split(strTemplateDayIDs, "_")
@@ -2171,7 +2171,7 @@ Public Class clsDataSource
                         End If
                     Next
 
-                Case 3      ' TemplateTerm
+                Case gcintTemplateTermMode      ' TemplateTerm
                     ' Extract template week id.
                     If IsDBNull(rwRow.Item("Week_IDs")) Then
                         objMessage.DisplayAndLog("ApplyTempleteInTerm(): Error: data of the template term " & _
@@ -2371,12 +2371,12 @@ Public Class clsDataSource
         Dim strTemplateTableName As String = ""
         Dim dtTable As New DataTable
 
-        If intType = 1 Then
+        If intType = gcintTemplateDayMode Then
             blnFindResult = True
             strTableName = "TemplateDay"
             strElementName = "Day_IDs"
             strTemplateTableName = "TemplateWeek"
-        ElseIf intType = 2 Then
+        ElseIf intType = gcintTemplateWeekMode Then
             strTableName = "TemplateWeek"
             strElementName = "Week_IDs"
             strTemplateTableName = "TemplateTerm"
@@ -2430,12 +2430,12 @@ Public Class clsDataSource
         dtTable = New DataTable
 
         strTableName = ""
-        If intElementType = 1 Then
-            objTemplate.Type = 2
+        If intElementType = gcintTemplateDayMode Then
+            objTemplate.Type = gcintTemplateWeekMode
             strTableName = "TemplateWeek"
             strElementName = "Day_IDs"
-        ElseIf intElementType = 2 Then
-            objTemplate.Type = 3
+        ElseIf intElementType = gcintTemplateWeekMode Then
+            objTemplate.Type = gcintTemplateTermMode
             strTableName = "TemplateTerm"
             strElementName = "Week_IDs"
         Else
@@ -2487,13 +2487,13 @@ Public Class clsDataSource
         Dim strTable As String = ""
         Try
             Select Case intTemplateMode
-                Case 1  ' Template Day
+                Case gcintTemplateDayMode  ' Template Day
                     strTable = "TemplateDay"
 
-                Case 2  ' TemplateWeek
+                Case gcintTemplateWeekMode  ' TemplateWeek
                     strTable = "TemplateWeek"
 
-                Case 3  ' TemplateTerm
+                Case gcintTemplateTermMode  ' TemplateTerm
                     strTable = "TemplateTerm"
 
                 Case Else
@@ -2508,7 +2508,7 @@ Public Class clsDataSource
                 Return ltTemplateNames
             End If
 
-            If intTemplateMode = 1 Then
+            If intTemplateMode = gcintTemplateDayMode Then
                 ltTemplateNames.Add("No School Bell Day")
             End If
             If dtDataTable.Rows.Count > 0 Then
@@ -2535,15 +2535,15 @@ Public Class clsDataSource
 
         Try
             Select Case intTemplateMode
-                Case 1  ' Template Day
+                Case gcintTemplateDayMode  ' Template Day
                     strTable = "TemplateDay"
                     strElement = "Bell_Settings"
 
-                Case 2  ' TemplateWeek
+                Case gcintTemplateWeekMode  ' TemplateWeek
                     strTable = "TemplateWeek"
                     strElement = "Day_IDs"
 
-                Case 3  ' TemplateTerm
+                Case gcintTemplateTermMode  ' TemplateTerm
                     strTable = "TemplateTerm"
                     strElement = "Week_IDs"
 
@@ -3400,7 +3400,7 @@ Public Class clsDataSource
     Public Function DeleteRowInTable(ByVal strTable As String, ByVal intMode As Integer) As Boolean
         Dim blnOK As Boolean
 
-        If intMode <> 3 Then
+        If intMode <> gcintDelete Then
             MsgBox("DeleteRowInTable() Error: the input parameter intMode " & intMode & _
                 " is invalid for deleting record in the " & strTable & " table")
             Return False
@@ -3769,7 +3769,7 @@ Public Class clsDataSource
             Next
 
             If intCount > 0 Then
-                DeleteRowInTable("AlarmDrills", 3)
+                DeleteRowInTable("AlarmDrills", gcintDelete)
             End If
         Catch ex As Exception
             objMessage.DisplayAndLog("GetDrillRowList() Exception: " & ex.Message)

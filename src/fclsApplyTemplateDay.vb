@@ -33,7 +33,7 @@ Public Class fclsApplyTemplateDay
         End If
 
         ' Type code 1 lists day templates, the same code the term grid's Day button uses.
-        cmboxNameList.DataSource = objData.GetTemplateNameList(1)
+        cmboxNameList.DataSource = objData.GetTemplateNameList(gcintTemplateDayMode)
         ' This is appended to the designer text "Apply to: ".
         lblApplyTo.Text &= strTargetDate
     End Sub

@@ -92,9 +92,9 @@ Public Class fclsApplyTemplateOnTermGrid
         ' The old name is cleared before the list is bound again for the new type.
         cmboxName.Text = ""
         ltNames = New List(Of String)
-        intSelectedTemplateMode = 1
+        intSelectedTemplateMode = gcintTemplateDayMode
         ' The type code matches the one later passed to ApplyTempleteInTerm.
-        ltNames = objData.GetTemplateNameList(1)
+        ltNames = objData.GetTemplateNameList(gcintTemplateDayMode)
         ltNames.Sort()
         cmboxName.DataSource = ltNames
         cmboxName.Enabled = True
@@ -115,8 +115,8 @@ Public Class fclsApplyTemplateOnTermGrid
     Private Sub rdbtnWeek_Click(sender As System.Object, e As System.EventArgs) Handles rdbtnWeek.Click
         cmboxName.Text = ""
         ltNames = New List(Of String)
-        intSelectedTemplateMode = 2
-        ltNames = objData.GetTemplateNameList(2)
+        intSelectedTemplateMode = gcintTemplateWeekMode
+        ltNames = objData.GetTemplateNameList(gcintTemplateWeekMode)
         ltNames.Sort()
         cmboxName.DataSource = ltNames
         cmboxName.Enabled = True
@@ -134,8 +134,8 @@ Public Class fclsApplyTemplateOnTermGrid
     Private Sub rdbtnTerm_Click(sender As System.Object, e As System.EventArgs) Handles rdbtnTerm.Click
         cmboxName.Text = ""
         ltNames = New List(Of String)
-        intSelectedTemplateMode = 3
-        ltNames = objData.GetTemplateNameList(3)
+        intSelectedTemplateMode = gcintTemplateTermMode
+        ltNames = objData.GetTemplateNameList(gcintTemplateTermMode)
         ltNames.Sort()
         cmboxName.DataSource = ltNames
         cmboxName.Enabled = True

@@ -651,9 +651,9 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
 
     ' State 2 is set when an existing row is clicked for editing and is kept here, so the change
     ' replaces that row. Any other state starts a new add with State 1.
-    If Not objHolidayUnderChange.State = 2 Then 'change address of object to show a new change is underway
+    If Not objHolidayUnderChange.State = gcintUpdate Then 'change address of object to show a new change is underway
       objHolidayUnderChange = New HolidayUnderChange
-      objHolidayUnderChange.State = 1
+      objHolidayUnderChange.State = gcintNew
     End If
 
     'Check if the holiday to be added is identical with any others in ltHolidayIndividualYear?
@@ -826,7 +826,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       If ltHolidayGridData Is Nothing Then ' an empty holiday gridview presents
         ltHolidayGridData = New List(Of HolidayGridData)
         ltHolidayGridData.Add(objHoliday)
-        objHolidayUnderChange.State = 1
+        objHolidayUnderChange.State = gcintNew
         objHolidayUnderChange.IsSettled = True
         objHolidayUnderChange.RowIndex = 0
         Return True
@@ -834,7 +834,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
 
       If ltHolidayGridData.Count < 1 Then 'ltHolidayGridData exists but holiday gridview is empty
         ltHolidayGridData.Add(objHoliday)
-        objHolidayUnderChange.State = 1
+        objHolidayUnderChange.State = gcintNew
         objHolidayUnderChange.IsSettled = True
         objHolidayUnderChange.RowIndex = 0
         Return True
@@ -844,7 +844,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
       If objHolidayUnderChange.RowIndex <> -1 Then
         ltHolidayGridData.Remove(ltHolidayGridData(objHolidayUnderChange.RowIndex))  'remove the old holiday row
         ltHolidayGridData.Insert(objHolidayUnderChange.RowIndex, objHoliday) 'insert the new holiday row
-        objHolidayUnderChange.State = 2
+        objHolidayUnderChange.State = gcintUpdate
         objHolidayUnderChange.IsSettled = True
         Return True
       End If
@@ -879,7 +879,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
           ' order. A holiday whose date equals an existing one lands after it.
           If dtObjDate < ltHolidayGridData(intIndexNo).GetDate Then 'convert string to date type for comparing
             ltHolidayGridData.Insert(intIndexNo, objHoliday)
-            objHolidayUnderChange.State = 1
+            objHolidayUnderChange.State = gcintNew
             blnDateDropped = True
             objHolidayUnderChange.RowIndex = intIndexNo
             Exit For
@@ -889,7 +889,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
           ltHolidayGridData.Add(objHoliday)
           objHolidayUnderChange.RowIndex = ltHolidayGridData.Count - 1
         End If
-        objHolidayUnderChange.State = 1
+        objHolidayUnderChange.State = gcintNew
         objHolidayUnderChange.IsSettled = True
       End If
       Return True
@@ -912,13 +912,13 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     If objHolidayUnderChange.IsSettled Then 'only if a holiday is being changed
       ' State 1 means the row was newly added, so undo removes it. State 2 means an existing row
       ' was edited, so undo puts RowBackup back at the same index.
-      If objHolidayUnderChange.State = 1 Then
+      If objHolidayUnderChange.State = gcintNew Then
         If MessageBox.Show("Are you sure you want to remove """ & ltHolidayGridData(objHolidayUnderChange.RowIndex).Holiday & """ ?", "Cancel Holiday Change", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
           Exit Sub
         Else
           ltHolidayGridData.Remove(ltHolidayGridData(objHolidayUnderChange.RowIndex))
         End If
-      ElseIf objHolidayUnderChange.State = 2 Then
+      ElseIf objHolidayUnderChange.State = gcintUpdate Then
         ltHolidayGridData.Remove(ltHolidayGridData(objHolidayUnderChange.RowIndex))
         ltHolidayGridData.Insert(objHolidayUnderChange.RowIndex, objHolidayUnderChange.RowBackup)
       Else
@@ -1097,14 +1097,14 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
                     ltTermInfoList.Remove(ltTermInfoList(intTermIndexNo))
                   Else 'reset term end
                     ltTermInfoList(intTermIndexNo).EndDate = dtNewTermEnd
-                    ltTermInfoList(intTermIndexNo).Code = 2
+                    ltTermInfoList(intTermIndexNo).Code = gcintUpdate
                   End If
                 Else 'changed term startdate
                   ltTermInfoList(intTermIndexNo).StartDate = dtNewTermStart
                   If dtNewTermEnd <> dtExistTermEnd Then 'changed term end date
                     ltTermInfoList(intTermIndexNo).EndDate = dtNewTermEnd
                   End If
-                  ltTermInfoList(intTermIndexNo).Code = 2
+                  ltTermInfoList(intTermIndexNo).Code = gcintUpdate
                 End If
                 blnMapped = True
                 Exit For 'term loop ends
@@ -1351,7 +1351,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
             ltHolidayInfoList.Remove(ltHolidayInfoList(intSaveHolidayIndex))
           Else 'only holiday name change
             ltHolidayInfoList(intSaveHolidayIndex).Name = strNewHolidayName
-            ltHolidayInfoList(intSaveHolidayIndex).State = 2
+            ltHolidayInfoList(intSaveHolidayIndex).State = gcintUpdate
           End If
           blnHasNewHoliday = True
           Exit For

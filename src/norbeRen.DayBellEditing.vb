@@ -852,10 +852,10 @@ Partial Public Class norbeRen
 
             ' DateInChange is kept so the box text can be restored after a refused edit. Mode 0 is
             ' a date, 1 to 3 are template or special modes, and any other value is rejected.
-            Case 0 ' check if text box value is date
+            Case gcintSpecificDayMode ' check if text box value is date
                 objDayBell.DateInChange = objDayBell.CurrentDate
 
-            Case 1, 2, 3 ' if title is a template, timetable is set ready
+            Case gcintTemplateDayMode, gcintTemplateWeekMode, gcintTemplateTermMode ' if title is a template, timetable is set ready
                 objDayBell.NameInChange = objDayBell.CurrentName
 
             Case Else
@@ -877,9 +877,9 @@ Partial Public Class norbeRen
         ' populate bell information for current box
         Select Case objDayBell.CurrentMode
             ' Mode -1 loads nothing and leaves the grid as it is.
-            Case -1
+            Case gcintInitialMode
                 Exit Sub
-            Case 0 ' current mode is date
+            Case gcintSpecificDayMode ' current mode is date
                 objDayBell.DayData.IsTemplateDay = False
                 objDayBell.DayData.BellDate = objDayBell.CurrentDate
 
@@ -939,7 +939,7 @@ Partial Public Class norbeRen
             Case Else ' current mode is special event or template
 
                 ' Mode 1 templates are editable; other modes are read-only special bells.
-                If objDayBell.CurrentMode = 1 Then ' if bell mode is template
+                If objDayBell.CurrentMode = gcintTemplateDayMode Then ' if bell mode is template
                     objDayBell.IsReadOnly = False
 
                     MyDataGridViewDay.ReadOnly = False
@@ -980,7 +980,7 @@ Partial Public Class norbeRen
 
             ' Empty settings are an error only for an existing record; a BellRecordID of -1 marks
             ' a new record, which loads an empty grid.
-            If objDayBell.CurrentMode = 0 Then
+            If objDayBell.CurrentMode = gcintSpecificDayMode Then
                 objMessage.DisplayAndLog("ProcessNewDay() Error: the bell timetable on " _
                         & objDayBell.CurrentDate.ToString("d") & " were not found in DataSet.")
             Else

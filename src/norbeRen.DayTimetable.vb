@@ -82,7 +82,7 @@ Partial Public Class norbeRen
         If lt.Count < gcintMaxBellsPerDay Then
             ' Template mode (1), and dates from today on, get a trailing blank row to type a new
             ' bell into. Past dates and any other mode get none, so no bell can be added there.
-            If objDayBell.CurrentMode = 1 Or (objDayBell.CurrentMode = 0 And objDayBell.CurrentDate >= Today) Then
+            If objDayBell.CurrentMode = gcintTemplateDayMode Or (objDayBell.CurrentMode = gcintSpecificDayMode And objDayBell.CurrentDate >= Today) Then
                 lt.Add(New DayGridData)
             End If
         End If
@@ -102,7 +102,7 @@ Partial Public Class norbeRen
     ''' With no "#" rows the result is 1.
     ''' </summary>
     Private Sub CheckDayGridViewAndSetSpecialBellID()
-        If objDayBell.CurrentMode = 0 Or objDayBell.CurrentMode = 1 Then
+        If objDayBell.CurrentMode = gcintSpecificDayMode Or objDayBell.CurrentMode = gcintTemplateDayMode Then
             Dim intID As Integer
             Dim x() As String
             Dim strNewBellString As String
@@ -135,7 +135,7 @@ Partial Public Class norbeRen
     End Sub
 
     Private Sub btnDayLeftArrow_Click(sender As System.Object, e As System.EventArgs) Handles btnDayLeftArrow.Click
-        If objDayBell.CurrentMode <> 0 Then
+        If objDayBell.CurrentMode <> gcintSpecificDayMode Then
             Exit Sub
         End If
 
@@ -162,7 +162,7 @@ Partial Public Class norbeRen
     End Sub
 
     Private Sub btnDayRightArrow_Click(sender As System.Object, e As System.EventArgs) Handles btnDayRightArrow.Click
-        If objDayBell.CurrentMode <> 0 Then
+        If objDayBell.CurrentMode <> gcintSpecificDayMode Then
             Exit Sub
         End If
 
@@ -207,7 +207,7 @@ Partial Public Class norbeRen
         ' first.
         objDayBell = New DayBellInfo
 
-        objDayBell.CurrentMode = 0
+        objDayBell.CurrentMode = gcintSpecificDayMode
         objDayBell.CurrentDate = dtDate
 
         txtboxDay.Text = dtDate.ToString("D")
@@ -313,7 +313,7 @@ LABEL_PROCESS_COMPLETE:
         Dim blnSaved As Boolean = False
         Dim str As String = ""
 
-        If objDayBell.CurrentMode = 0 Then
+        If objDayBell.CurrentMode = gcintSpecificDayMode Then
             str = objDayBell.CurrentDate.ToString("d")
         Else
             str = objDayBell.CurrentName
@@ -499,7 +499,7 @@ LABEL_PROCESS_COMPLETE:
                 If objData.SaveTemplate(objTemplateData) Then
                     blnSaved = True
 
-                    SetupTemplateDataList(1)
+                    SetupTemplateDataList(TemplateType.Day)
                     ' A new template now has its row, which the next save updates.
                     objTemplateData.ID = ltTemplateDataList.Find(Function(t) t.Name.Equals(objTemplateData.Name)).ID
                     RefreshTemplateDayGridView(ltTemplateNameList)
@@ -735,7 +735,7 @@ LABEL_PROCESS_COMPLETE:
 
             ' An empty template cannot be saved, so Save stays off for a template with only the
             ' blank row.
-            If objDayBell.CurrentMode = 1 And objDayBell.RowList.Count < 2 Then
+            If objDayBell.CurrentMode = gcintTemplateDayMode And objDayBell.RowList.Count < 2 Then
                 btnDaySave.Enabled = False
             Else
                 btnDaySave.Enabled = True

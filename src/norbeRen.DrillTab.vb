@@ -329,7 +329,7 @@ Partial Public Class norbeRen
             End If
 
 
-            Dim intDrillTableAction As Integer = 0 ' default
+            Dim intDrillTableAction As Integer = gcintInitial ' default
 
             ' Settings are joined with a leading and a trailing bar. For example, two list items
             ' "A" and "B" give "|A|B|", and this whole string replaces the column value for the
@@ -354,11 +354,11 @@ Partial Public Class norbeRen
             If objDayDrillInfo.ID > 0 Then
 
                 ' DayDrill info is read from the table or saved into the table
-                intDrillTableAction = 2
+                intDrillTableAction = gcintEdit
 
             Else ' objDayDrillInfo.ID = 0, a drill entry does not exist in the table
 
-                intDrillTableAction = 4
+                intDrillTableAction = gcintAdd
 
                 ' Insert a row in 'AlarmDrills' table
                 rwDrillDataRow = objData.NewDataRow("AlarmDrills")
@@ -370,7 +370,7 @@ Partial Public Class norbeRen
             End If
 
 
-            If intDrillTableAction = 0 Then
+            If intDrillTableAction = gcintInitial Then
                 btnSaveDayDrill.Enabled = False
                 Exit Sub ' Nothing to update in the table
             End If
@@ -864,7 +864,7 @@ Partial Public Class norbeRen
                     Exit Sub
                 End If
 
-                Dim intDrillTableAction As Integer = 2
+                Dim intDrillTableAction As Integer = gcintEdit
 
                 ' Update List Box 'lstboxDayDrills'
                 ' Update DayDrillInfo's day drill settings
@@ -883,7 +883,7 @@ Partial Public Class norbeRen
                     ' today's controller settings are refreshed only if that delete succeeds.
                     If lstboxDayDrills.Items.Count <= 0 Then ' All day drills are deleted
 
-                        intDrillTableAction = 3
+                        intDrillTableAction = gcintDelete
 
                         '  Since Drill is empty, .ID remains unchanged 
                         rwDrillDataRow.Delete()

@@ -72,7 +72,7 @@ Partial Public Class norbeRen
             Exit Function
         Else
             If objTemplateDataState.ChangedType = 1 Then
-                If objDayBell.IsChanged And objDayBell.CurrentMode = 1 Then
+                If objDayBell.IsChanged And objDayBell.CurrentMode = gcintTemplateDayMode Then
                     If ProcessDayBellChanges() Then
                         ProcessTemplateChange = ProcessAndSaveDayBell()
                     Else
@@ -285,7 +285,7 @@ Partial Public Class norbeRen
 
         ' Mode 1 lists day templates; the items are cleared first so repeated calls add no
         ' duplicates.
-        lt = objData.GetTemplateNameList(1)
+        lt = objData.GetTemplateNameList(TemplateType.Day)
 
         cmboxDayListOnWeekGrid.Items.Clear()
 
@@ -304,7 +304,7 @@ Partial Public Class norbeRen
 
         ' Mode 2 lists week templates; the items are cleared first so repeated calls add no
         ' duplicates.
-        lt = objData.GetTemplateNameList(2)
+        lt = objData.GetTemplateNameList(TemplateType.Week)
 
         cmboxWeekListOnTermGrid.Items.Clear()
 
@@ -698,7 +698,7 @@ Partial Public Class norbeRen
 
                 Select Case strTemplateMode
 
-                    Case 1
+                    Case TemplateType.Day
                         ' If the pending day bell is not resolved, nothing more is set up and
                         ' False is returned.
                         If Not CheckAndProcessDayBell() Then
@@ -708,7 +708,7 @@ Partial Public Class norbeRen
                         objTemplateData.Type = TemplateType.Day
                         objTemplateData.Settings = ""
                         objDayBell.IsNewTemplateDay = True
-                        objDayBell.CurrentMode = 1
+                        objDayBell.CurrentMode = gcintTemplateDayMode
                         objDayBell.DayData = New DayBellData
 
                         objDayBell.DayData.IsTemplateDay = True
@@ -718,13 +718,13 @@ Partial Public Class norbeRen
                         btnCreateTemplate.Enabled = False
                         btnTemplateDelete.Enabled = False
 
-                    Case 2
+                    Case TemplateType.Week
                         objTemplateData.Type = TemplateType.Week
 
                         ShowTemplateWeekGrid(strNewName)
                         btnTemplateDelete.Enabled = True
 
-                    Case 3
+                    Case TemplateType.Term
                         objTemplateData.Type = TemplateType.Term
 
                         ShowTemplateTermGrid(strNewName)

@@ -94,7 +94,7 @@ Partial Public Class norbeRen
 
         ' Template day names are checked against ltTemplateNameList, while week and term names are
         ' checked against the drop-down items.
-        If intCurrentType = 1 Then
+        If intCurrentType = TemplateType.Day Then
             'Current type = 1 template day
             If ltTemplateNameList.Contains(cmboxTemplateName.Text) Then blnNameIsExist = True
         Else
@@ -108,13 +108,13 @@ Partial Public Class norbeRen
         'the current template name exists - go ahead
         Dim strTemplateName As String = ""
         Select Case intCurrentType
-            Case 1
-                intTemplateType = 1
+            Case TemplateType.Day
+                intTemplateType = TemplateType.Day
                 strTemplateName = "Template Day"
-            Case 2
-                intTemplateType = 2
-            Case 3
-                intTemplateType = 3
+            Case TemplateType.Week
+                intTemplateType = TemplateType.Week
+            Case TemplateType.Term
+                intTemplateType = TemplateType.Term
         End Select
 
         objRenameCloneForm = New fclsRenameOrCloneTemplate(cmboxTemplateName.Text, blnFromSave, intTemplateType)
@@ -127,16 +127,16 @@ Partial Public Class norbeRen
             ' The template list is reloaded before the new name is put in the combo box, so the
             ' selection can find the renamed or copied template.
             Call SetupTemplateDataList(intTemplateType)
-            If intTemplateType = 1 Then
+            If intTemplateType = TemplateType.Day Then
                 cmboxTemplateName.Text = norbeRen.NewTemplateName
                 cmboxTemplateName.SelectAll()
                 ' When the day bell is in mode 1, pending template changes are processed before
                 ' the timetable is shown again under the new name.
-                If objDayBell.CurrentMode = 1 Then
+                If objDayBell.CurrentMode = gcintTemplateDayMode Then
                     If objTemplateDataState.IsChanged Then
                         Call ProcessDayBellChanges()
                     End If
-                    Call ShowTemplateDayTimetable(norbeRen.NewTemplateName, 1)
+                    Call ShowTemplateDayTimetable(norbeRen.NewTemplateName, TemplateType.Day)
                 End If
                 Call RefreshTemplateDayGridView(ltTemplateNameList)
                 Exit Sub
@@ -265,7 +265,7 @@ Partial Public Class norbeRen
 
         intCurrentType = objTemplateDataState.CurrentType
         Select Case intCurrentType
-            Case 1 'template day
+            Case TemplateType.Day 'template day
                 'ask whether we are sure to delete the template day:
                 'if the template day is used in one or more template weeks, we will remove from week and set "" in the week
                 If objData.FindTemplateInCompositeTemplate(1, strTemplateName) Then
@@ -292,11 +292,11 @@ Partial Public Class norbeRen
                 If Not blnSuccess Then Exit Sub
 
                 'refresh the template day grid data and datagridview
-                Call SetupTemplateDataList(1)
+                Call SetupTemplateDataList(TemplateType.Day)
                 Call RefreshTemplateDayGridView(ltTemplateNameList)
                 cmboxTemplateName.Text = "Input or select a template name."
 
-            Case 2 'template week
+            Case TemplateType.Week 'template week
                 'ask whether this template week is used in template term, and whether we want to delete it?
                 strDeletedWeekName = cmboxTemplateName.Text
                 If objData.FindTemplateInCompositeTemplate(2, strTemplateName) Then
@@ -320,14 +320,14 @@ Partial Public Class norbeRen
                 Next
                 If Not blnSuccess Then Exit Sub
 
-                Call SetupTemplateDataList(2)
-                Call UpdateTemplateNameDropDownList(2)
+                Call SetupTemplateDataList(TemplateType.Week)
+                Call UpdateTemplateNameDropDownList(TemplateType.Week)
                 Call RefreshTemplateWeekGridView()
                 cmboxTemplateName.Text = "Input or select a template name."
                 Call HideDayListOnWeekGrid()
 
 
-            Case 3 'template term
+            Case TemplateType.Term 'template term
                 'retrieve all templateterm templates from database again
                 strTemplateName = cmboxTemplateName.Text
                 If MessageBox.Show("Are you sure you want to delete the template term """ & strTemplateName & """?", "Delete a Template Term", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
@@ -343,22 +343,22 @@ Partial Public Class norbeRen
                 Next
                 If Not blnSuccess Then Exit Sub
 
-                Call SetupTemplateDataList(3)
-                Call UpdateTemplateNameDropDownList(3)
+                Call SetupTemplateDataList(TemplateType.Term)
+                Call UpdateTemplateNameDropDownList(TemplateType.Term)
                 Call RefreshTemplateTermGridView()
                 objTemplateDataState.ChangedType = 3
 
         End Select
 
         'refresh the template name list in year tab to avoid user applying a deleted template name.
-        If intCurrentType = 1 Then
+        If intCurrentType = TemplateType.Day Then
             ' The year tab list is refreshed only when its radio button for this type is enabled,
             ' so a deleted day or week is not offered for applying. Terms are never listed there,
             ' so a term deletion needs no refresh.
             If rdbtnTemplateDay.Enabled Then
                 Call UpdateTemplateNameListOnYearTab()
             End If
-        ElseIf intCurrentType = 2 Then
+        ElseIf intCurrentType = TemplateType.Week Then
             If rdbtnTemplateWeek.Enabled Then
                 Call UpdateTemplateNameListOnYearTab()
             End If
@@ -367,17 +367,17 @@ Partial Public Class norbeRen
         'after the template is deleted, disable the delete button
         btnTemplateDelete.Enabled = False
         MyTemplateDayAndTermDataGridView.ClearSelection()
-        If objDayBell.CurrentMode <> 0 Then txtboxDay.Text = ""
+        If objDayBell.CurrentMode <> gcintSpecificDayMode Then txtboxDay.Text = ""
     End Sub
 
     Private Sub btnTemplateChangeCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTemplateChangeCancel.Click
         Select Case objTemplateDataState.CurrentType
-            Case 1
+            Case TemplateType.Day
                 btnTemplateChangeCancel.Enabled = False
                 Exit Sub
-            Case 2
+            Case TemplateType.Week
                 Call ShowTemplateWeekGrid(objTemplateData.Name)  'this template name used as a flag only to refresh the week textbox and week data.
-            Case 3
+            Case TemplateType.Term
                 ' A week picked on the grid is undone by showing the term as it was saved, which
                 ' also brings back its removed weeks.
                 If objTemplateDataState.ChangedType = 3 Then Call ShowTemplateTermGrid(objTemplateData.Name)
@@ -432,12 +432,12 @@ Partial Public Class norbeRen
             Dim intTemplateType As Integer = objTemplateDataState.CurrentType
             Dim blnDayExists As Boolean = False
             Select Case intTemplateType
-                Case 1  '1 = Template Day
+                Case TemplateType.Day  '1 = Template Day
                     ' Template day changes are not saved here. The function reports True without
                     ' writing anything.
                     SaveTemplateChange = True
                     Exit Function
-                Case 2 'Template Week
+                Case TemplateType.Week 'Template Week
                     strTable = "TemplateWeek"
                     Dim i As Integer
                     ' A template week is always stored as exactly seven day IDs, one for each of
@@ -481,7 +481,7 @@ Partial Public Class norbeRen
                         End If
                     Next
                     'template week requires 7 settings of day id
-                Case 3 'Template Term
+                Case TemplateType.Term 'Template Term
                     strTable = "TemplateTerm"
                     Dim i As Integer
                     ' Count - 2 leaves out the trailing blank row the term list always keeps. With
@@ -526,7 +526,7 @@ Partial Public Class norbeRen
             End If
 
             Call UpdateTemplateNameDropDownList(intTemplateType)
-            If intTemplateType = 2 Then
+            If intTemplateType = TemplateType.Week Then
                 If rdbtnTemplateWeek.Enabled Then
                     Call UpdateTemplateNameListOnYearTab()
                 End If

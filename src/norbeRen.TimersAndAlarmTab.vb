@@ -48,8 +48,8 @@ Partial Class norbeRen
         If strType = "Template Day" Then
             ' CurrentType 1, 2 and 3 mean day, week and term, the same numbers passed to
             ' GetTemplateDataList.
-            objTemplateDataState.CurrentType = 1
-            SetupTemplateDataList(1)
+            objTemplateDataState.CurrentType = TemplateType.Day
+            SetupTemplateDataList(TemplateType.Day)
             Dim ltTemplateDayName As New List(Of String)
             ltTemplateDayName.Add("Input a template name or select from grid list.")
             cmboxTemplateName.DataSource = ltTemplateDayName
@@ -58,19 +58,19 @@ Partial Class norbeRen
             Me.MyTemplateDayAndTermDataGridView.ReadOnly = True
             ShowTemplateDayGrid()
         ElseIf strType = "Template Week" Then
-            objTemplateDataState.CurrentType = 2
-            SetupTemplateDataList(2)
+            objTemplateDataState.CurrentType = TemplateType.Week
+            SetupTemplateDataList(TemplateType.Week)
             ' Week templates are built from day templates, so the day list is loaded. Term
             ' templates need both day and week lists.
-            ltTemplateDayDataList = objData.GetTemplateDataList(1)
-            UpdateTemplateNameDropDownList(2)
+            ltTemplateDayDataList = objData.GetTemplateDataList(TemplateType.Day)
+            UpdateTemplateNameDropDownList(TemplateType.Week)
             UpdateDayNameListOnWeekGrid()
         ElseIf strType = "Template Term" Then
-            objTemplateDataState.CurrentType = 3
-            SetupTemplateDataList(3)
-            ltTemplateDayDataList = objData.GetTemplateDataList(1)
-            ltTemplateWeekDataList = objData.GetTemplateDataList(2)
-            UpdateTemplateNameDropDownList(3)
+            objTemplateDataState.CurrentType = TemplateType.Term
+            SetupTemplateDataList(TemplateType.Term)
+            ltTemplateDayDataList = objData.GetTemplateDataList(TemplateType.Day)
+            ltTemplateWeekDataList = objData.GetTemplateDataList(TemplateType.Week)
+            UpdateTemplateNameDropDownList(TemplateType.Term)
             ' The term week list starts empty on every switch.
             ltTemplateTermWeeks = New List(Of TemplateTermGridData)
             UpdateWeekNameListOnTermGrid()
