@@ -37,7 +37,7 @@ Public Class fclsApplyTemplateOnTermGrid
     End Sub
 
 
-    Private Sub fclsApplyTemplate_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub fclsApplyTemplateOnTermGrid_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
 
         ' Term templates are offered only when applying to a whole term.
         If Not blnIsTerm Then

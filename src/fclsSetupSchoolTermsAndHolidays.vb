@@ -73,7 +73,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
   ''' Set-but-unsaved changes are offered for saving before plainly unsaved ones. Answering No
   ''' resets the change tracker.
   ''' </summary>
-  Private Sub fclsSetupSchoolYear_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+  Private Sub fclsSetupSchoolTermsAndHolidays_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
     CheckAndProcessSettledTerm()
     CheckAndProcessUnsavedTerm()
     CheckAndProcessSettledHoliday()
@@ -960,7 +960,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     End If
   End Sub
 
-  Private Sub btnCancelTermChange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelTermChanges.Click
+  Private Sub btnCancelTermChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelTermChanges.Click
 
     If MessageBox.Show("Are you sure you want to cancel all changes you have made?", "Confirm Deleting Term", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
       ' Reloads the year from the store, discarding every unsaved term edit shown in the grid.
@@ -1006,7 +1006,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     End Try
   End Sub
 
-  Private Sub btnCancelTermDeletion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUndoTermDeletion.Click
+  Private Sub btnUndoTermDeletion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUndoTermDeletion.Click
     If Not objBackupDeletedTermRow Is Nothing Then
       If objBackupDeletedTermRow.Index >= 0 Then
         ' If the list has shrunk below the saved index, the term is appended at the end.
@@ -1027,7 +1027,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
 
   ''' <summary>
   ''' Closing is never cancelled here. A failed save is reported and the window still closes.
-  ''' Not wired to Closing: fclsSetupSchoolYear_Closing already offers every unsaved change.
+  ''' Not wired to Closing: fclsSetupSchoolTermsAndHolidays_Closing already offers every unsaved change.
   ''' </summary>
   Private Sub SetupSchoolTermsAndHolidays_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
     If blnTermSaved = False Or blnHolidaySaved = False Then
@@ -1219,7 +1219,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     End If
   End Sub
 
-  Private Sub dgvHolidayGrid_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvHolidayGridData.CellClick
+  Private Sub dgvHolidayGridData_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvHolidayGridData.CellClick
     '1st click for a row and mark it for delete
     If e.ColumnIndex < 0 Then 'clicked on the entire row via column heading
       btnDeleteHoliday.Enabled = True
@@ -1251,7 +1251,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     '3rd click for a row to unselect it
   End Sub
 
-  Private Sub dgvHolidayGrid_HightLightedRowsMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvHolidayGridData.MouseUp
+  Private Sub dgvHolidayGridData_HightLightedRowsMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvHolidayGridData.MouseUp
     ' Multi-row selection enables Delete only on a left-button release with two or more rows
     ' selected. A single row is armed through its header.
     If dgvHolidayGridData.SelectedRows Is Nothing Or dgvHolidayGridData.SelectedRows.Count < 2 Then
@@ -1262,7 +1262,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     End If
   End Sub
 
-  Private Sub btnHolidayDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteHoliday.Click
+  Private Sub btnDeleteHoliday_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteHoliday.Click
     Dim strPromptMsg As String
     If dgvHolidayGridData.SelectedRows.Count > 0 Then 'Any holiday row selected for deletion
 
@@ -1295,7 +1295,7 @@ Partial Public Class fclsSetupSchoolTermsAndHolidays
     blnHolidaySaved = False 'to cover the confused state which the UndoOneHolidayChange btn might have left
   End Sub
 
-  Private Sub btnSaveHoliday_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveHolidays.Click
+  Private Sub btnSaveHolidays_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveHolidays.Click
     'calls SaveHolidayInfo() to save holiday data from dgvHolidayGridData 
     If Not blnHolidaySaved Then
       If SaveHolidayInfo() Then

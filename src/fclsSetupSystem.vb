@@ -1046,7 +1046,7 @@ Public Class fclsSetupSystem
     Private Declare Auto Function FindWindow Lib "user32" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
 
     '*************************************************************************************************
-    ' Name:		rdboxElectricBell_Click()
+    ' Name:		rdbtnElectricBell_Click()
     '
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
@@ -1054,12 +1054,12 @@ Public Class fclsSetupSystem
     ' Action:	Set the value for the electric bell.
     '
     '*************************************************************************************************
-    Private Sub rdboxElectricBell_Click(sender As Object, e As EventArgs) Handles rdbtnElectricBell.Click
+    Private Sub rdbtnElectricBell_Click(sender As Object, e As EventArgs) Handles rdbtnElectricBell.Click
         intBellDeviceType = 1
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxAudioSpeaker_Click()
+    ' Name:		rdbtnAudioSpeaker_Click()
     '
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
@@ -1067,12 +1067,12 @@ Public Class fclsSetupSystem
     ' Action:	Set the value for the audio speaker.
     '
     '*************************************************************************************************
-    Private Sub rdboxAudioSpeaker_Click(sender As Object, e As EventArgs) Handles rdbtnAudioSpeaker.Click
+    Private Sub rdbtnAudioSpeaker_Click(sender As Object, e As EventArgs) Handles rdbtnAudioSpeaker.Click
         intBellDeviceType = 2
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxBellAndSpeaker_Click()
+    ' Name:		rdbtnBellAndSpeaker_Click()
     '
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
@@ -1080,18 +1080,18 @@ Public Class fclsSetupSystem
     ' Action:	Set the value for the bell and speaker.
     '
     '*************************************************************************************************
-    Private Sub rdboxBellAndSpeaker_Click(sender As Object, e As EventArgs) Handles rdbtnBellAndSpeaker.Click
+    Private Sub rdbtnBellAndSpeaker_Click(sender As Object, e As EventArgs) Handles rdbtnBellAndSpeaker.Click
         intBellDeviceType = 3
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxElectricBell_CheckedChanged()
+    ' Name:		rdbtnElectricBell_CheckedChanged()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     ' Action:	Mark the bell device setting as changed.
     '
     '*************************************************************************************************
-    Private Sub rdboxElectricBell_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnElectricBell.CheckedChanged
+    Private Sub rdbtnElectricBell_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnElectricBell.CheckedChanged
 
         blnSystemInfoChanged = True
         blnDeviceTypeIsChanged = True
@@ -1100,13 +1100,13 @@ Public Class fclsSetupSystem
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxAudioSpeaker_CheckedChanged()
+    ' Name:		rdbtnAudioSpeaker_CheckedChanged()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     ' Action:	Mark the bell device setting as changed.
     '
     '*************************************************************************************************
-    Private Sub rdboxAudioSpeaker_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnAudioSpeaker.CheckedChanged
+    Private Sub rdbtnAudioSpeaker_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnAudioSpeaker.CheckedChanged
 
         blnSystemInfoChanged = True
         blnDeviceTypeIsChanged = True
@@ -1115,13 +1115,13 @@ Public Class fclsSetupSystem
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxBellAndSpeaker_CheckedChanged()
+    ' Name:		rdbtnBellAndSpeaker_CheckedChanged()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     ' Action:	Mark the bell device setting as changed.
     '
     '*************************************************************************************************
-    Private Sub rdboxBellAndSpeaker_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnBellAndSpeaker.CheckedChanged
+    Private Sub rdbtnBellAndSpeaker_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnBellAndSpeaker.CheckedChanged
 
         blnSystemInfoChanged = True
         blnDeviceTypeIsChanged = True
@@ -1130,7 +1130,7 @@ Public Class fclsSetupSystem
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdbtnBellDevice_Click()
+    ' Name:		rdbtnAlarmBellDevice_Click()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     '
@@ -1138,35 +1138,35 @@ Public Class fclsSetupSystem
     '			of electric bell as the alarm device. 
     '
     '*************************************************************************************************
-    Private Sub rdbtnBellDevice_Click(sender As Object, e As EventArgs) Handles rdbtnAlarmBellDevice.Click
+    Private Sub rdbtnAlarmBellDevice_Click(sender As Object, e As EventArgs) Handles rdbtnAlarmBellDevice.Click
 
         intAlarmDeviceType = 1
 
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdbtnAudioDevice_Click()
+    ' Name:		rdbtnAlarmAudioDevice_Click()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     ' Action:	Save user selection
     '			of audio speaker as the alarm device. 
     '
     '*************************************************************************************************
-    Private Sub rdbtnAudioDevice_Click(sender As Object, e As EventArgs) Handles rdbtnAlarmAudioDevice.Click
+    Private Sub rdbtnAlarmAudioDevice_Click(sender As Object, e As EventArgs) Handles rdbtnAlarmAudioDevice.Click
 
         intAlarmDeviceType = 2
 
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxAlarmBellAndAudioDevice_Click()
+    ' Name:		rdbtnAlarmBellAndAudioDevice_Click()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     ' Action:	Save user selection 
     '			of bell and audio speaker as the alarm device. 
     '
     '*************************************************************************************************
-    Private Sub rdboxAlarmBellAndAudioDevice_Click(sender As Object, e As EventArgs) Handles rdbtnAlarmBellAndAudioDevice.Click
+    Private Sub rdbtnAlarmBellAndAudioDevice_Click(sender As Object, e As EventArgs) Handles rdbtnAlarmBellAndAudioDevice.Click
 
         intAlarmDeviceType = 3
 
@@ -1201,12 +1201,12 @@ Public Class fclsSetupSystem
     End Sub
 
     '*************************************************************************************************
-    ' Name:		rdboxAlarmBellAndAudioDevice_CheckedChanged()
+    ' Name:		rdbtnAlarmBellAndAudioDevice_CheckedChanged()
     ' Inputs:	Sender as Object, e as System.EventArgs
     ' Returns:	None
     '
     '*************************************************************************************************
-    Private Sub rdboxAlarmBellAndAudioDevice_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnAlarmBellAndAudioDevice.CheckedChanged
+    Private Sub rdbtnAlarmBellAndAudioDevice_CheckedChanged(sender As Object, e As EventArgs) Handles rdbtnAlarmBellAndAudioDevice.CheckedChanged
 
         blnSystemInfoChanged = True
         blnDeviceTypeIsChanged = True

@@ -70,7 +70,7 @@ Public Class fclsSpecialEvent
         objDayBellData = BellData
     End Sub
 
-    Private Sub fclsSpecialBellSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fclsSpecialEvent_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         blnInvalidID = False
         blnInvalidMaxBells = False
         nudIntervalMin.Visible = False

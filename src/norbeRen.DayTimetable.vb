@@ -385,7 +385,7 @@ LABEL_PROCESS_COMPLETE:
         btnThisYear.Enabled = True
     End Sub
 
-    Private Sub btnCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnDayCancel.Click
+    Private Sub btnDayCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnDayCancel.Click
         If objDayBell.IsReady Or objDayBell.IsUpdated Then
             If MessageBox.Show("Are you sure you want to cancel all changes made since last saving?", "Cancel Changes", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                 Exit Sub

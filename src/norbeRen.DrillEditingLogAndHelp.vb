@@ -309,7 +309,7 @@ Partial Public Class norbeRen
     ''' The buttons are enabled when an item is selected, but they are not disabled here when the
     ''' selection is cleared.
     ''' </summary>
-    Private Sub lstboxYearAlarmDrills_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstboxScheduledDrills.SelectedIndexChanged
+    Private Sub lstboxScheduledDrills_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstboxScheduledDrills.SelectedIndexChanged
         If lstboxScheduledDrills.SelectedItems.Count > 0 Then
             btnViewTheDayDrillDetails.Enabled = True
             btnRemoveTheDayDrill.Enabled = True
