@@ -1,7 +1,6 @@
 Option Explicit On
 Option Strict On
 
-
 ''' <summary>
 ''' Names in this module must match the database tables, columns and stored procedures they refer
 ''' to.
